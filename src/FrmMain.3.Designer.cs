@@ -1,0 +1,174 @@
+using System;
+using System.Drawing;
+using System.Windows.Forms;
+using Microsoft.VisualBasic;
+
+namespace BelbeFen
+{
+    public partial class FrmMain : Form
+    {
+        private void Aff_Bouton_Service()
+        {
+            int Y;
+            int I;
+
+            Panel_Service.Controls.Clear();
+
+            Panel_Personnel.Controls.Clear();
+            Select_Service = (-1).ToString();
+
+            Y = 0;
+            I = 0;
+
+            int Reste;
+
+            // largeur bouton 200
+            Reste = 0;
+
+            int Nb_Col_Service = (int)Conversion.Int((Panel_Service.Width - 50) / 200d);
+
+            // Affiche le bouton [-]
+            if (Pos_Service > 0)
+            {
+                var MyBut = new Button
+                {
+                    Top = 0,
+                    Width = 50,
+                    Height = 80,
+                    Left = 0,
+                    Tag = Pos_Service - Nb_Col_Service,
+                    FlatStyle = FlatStyle.Flat,
+                    BackColor = ModVariable.ColorPointageNoWork,
+                    ForeColor = Color.Black,
+                    Image = ImageList_Button_Next.Images[1]
+                };
+
+                Panel_Service.Controls.Add(MyBut);
+                MyBut.Click += Bouttons_Service_PlusMoins;
+
+                // decale à droite pour affichage des services
+                Reste = 56;
+            }
+            else
+            {
+                // Ajoute le bouton Tout le personnel
+                var _withBlock = new BService();
+                _withBlock.Font = new Font("Segoe UI Light", 10f);
+                _withBlock.BackColor = ModVariable.ColorPointageNoWork;
+                _withBlock.Left = checked(Y * 200 + Reste);
+                _withBlock.Top = 0;
+                _withBlock.Width = 194;
+                _withBlock.Height = 74;
+                _withBlock.Texte = ModLang.Lang.AllWoker;
+                _withBlock.Visible = true;
+                _withBlock.Region = ModShape.RoundedRegion(_withBlock.Size, 10, ModShape.Corner.None);
+                BService but = _withBlock;
+                Panel_Service.Controls.Add(_withBlock);
+                but.Click += new EventHandler(Bouttons_Service_Click);
+                Y += 1;
+            }
+
+            string Sql;
+            Sql = "Select Service from Personnels Group By Service ORDER BY Service ASC";
+            using (var MyConnection = new System.Data.SQLite.SQLiteConnection())
+            {
+                MyConnection.ConnectionString = "Data Source=" + ModVariable.DataDB;
+                MyConnection.Open();
+                using (var myCmd = new System.Data.SQLite.SQLiteCommand(Sql, MyConnection))
+                {
+                    using (var MyReader = myCmd.ExecuteReader())
+                    {
+                        while (MyReader.Read())
+                        {
+                            if (MyReader.HasRows && I >= Pos_Service)
+                            {
+                                if (MyReader["Service"].ToString() != string.Empty)
+                                {
+                                    var _withBlock1 = new BService();
+                                    var _withBlock1but = _withBlock1;
+                                    _withBlock1but.Font = new Font("Segoe UI Light", 10f);
+                                    _withBlock1but.BackColor = ModVariable.ColorPointageNoWork;
+                                    if (checked((Y + 1) * 200 + 50 + Reste) < Panel_Service.Width)
+                                    {
+                                        // Bouton normal
+                                        _withBlock1but.Left = checked(Y * 200 + Reste);
+                                        _withBlock1but.Top = 0;
+                                        _withBlock1but.Width = 194;
+                                        _withBlock1but.Height = 74;
+                                        _withBlock1but.Texte = MyReader["Service"].ToString();
+                                        _withBlock1but.Visible = true;
+                                        _withBlock1but.Region = ModShape.RoundedRegion(_withBlock1but.Size, 10, ModShape.Corner.None);
+                                        Panel_Service.Controls.Add(_withBlock1but);
+                                        _withBlock1but.Click += new EventHandler(Bouttons_Service_Click);
+                                    }
+                                    else
+                                    {
+                                        // Affiche le bouton [+]
+                                        var MyBut = new Button
+                                        {
+                                            Top = 0,
+                                            Width = 50,
+                                            Height = 80,
+                                            Left = checked(Y * 200 + Reste),
+                                            BackColor = ModVariable.ColorPointageNoWork,
+                                            ForeColor = Color.Black,
+                                            FlatStyle = FlatStyle.Flat,
+                                            Image = ImageList_Button_Next.Images[0],
+                                            Tag = I
+                                        };
+
+                                        Panel_Service.Controls.Add(MyBut);
+                                        MyBut.Click += Bouttons_Service_PlusMoins;
+                                        break;
+                                    }
+
+                                    _withBlock1but = null;
+                                    Y += 1;
+                                }
+                            }
+
+                            I += 1;
+                        }
+                    }
+                }
+            }
+
+            Panel_Service.Refresh();
+
+            BarcodeSet();
+        }
+
+        private void Bouttons_Service_Click(object sender, EventArgs e)
+        {
+            BService but;
+
+            Panel_Personnel.Controls.Clear();
+            Select_Service = string.Empty;
+            for (int I = 0, loopTo = Panel_Service.Controls.Count - 1; I <= loopTo; I += 1)
+            {
+                Panel_Service.Controls[I].BackColor = ModVariable.ColorPointageNoWork;
+                Panel_Service.Controls[I].ForeColor = Color.Black;
+            }
+
+            but = (BService)sender;
+            but.BackColor = ModVariable.ColorButSelect;
+            but.ForeColor = Color.Black;
+            Select_Service = but.Texte;
+            if (string.CompareOrdinal(Select_Service, ModLang.Lang.AllWoker) == 0)
+            {
+                Select_Service = string.Empty;
+            }
+
+            Aff_Bouton_Personnel(Select_Service);
+            BarcodeSet();
+        }
+
+        private void Bouttons_Service_PlusMoins(object sender, EventArgs e)
+        {
+            var but = (Button)sender;
+            Pos_Service = (int)Math.Round(Conversion.Val(but.Tag));
+            Aff_Bouton_Service();
+            BarcodeSet();
+        }
+    }
+}
