@@ -163,7 +163,7 @@ Partial Public Class FrmMain
 
         ' Params are saved here with the new date. A save error is only logged.
         Try
-            Save(AppPath)
+            ModParam.Save(AppPath)
         Catch ex As Exception
             Log_Write("Error Save Param Rapport Global" & vbNewLine & ex.Message)
         End Try
@@ -342,7 +342,7 @@ Partial Public Class FrmMain
         End If
 
         Try
-            Save(AppPath)
+            ModParam.Save(AppPath)
         Catch ex As Exception
             Log_Write("Error Save Param Rapport User" & vbNewLine & ex.Message)
         End Try
@@ -444,7 +444,7 @@ Partial Public Class FrmMain
                         Log_Write("Rapport To User OK : " & List(j + 3))
                         ' The next due date is written only after a successful send, so an
                         ' employee whose mail failed stays due.
-                        UpdateRecord("Personnels", List(j), "DateRapport", DateToDB(Now.AddDays(7), True), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                        UpdateRecord("Personnels", List(j), "DateRapport", DateToDB(Now.AddDays(7), True), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
                     Else
                         Log_Write("Error Send Mail Rapport for User to : " & List(j + 3))
                         ErrorSend = True
@@ -589,7 +589,7 @@ Partial Public Class FrmMain
 
                         If SendUserWeb(UData(0), UData(1), UData(2), UData(3), UData(4), UData(5), UserType) Then
                             Console.WriteLine("Update Personnels Send Data ID : " & UData(1))
-                            UpdateRecord("Personnels", CInt(UData(0)), "Web", DateToDB(Now, True), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                            UpdateRecord("Personnels", CInt(UData(0)), "Web", DateToDB(Now, True), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
                         End If
 
                     End If
@@ -640,7 +640,7 @@ Partial Public Class FrmMain
 
                         If SendDataWeb(CDat(0), CDat(1), CDate(CDat(2)), CDate(CDat(3)), TypeP, CDat(4), CDat(5)) Then
                             Console.WriteLine("Update Pointages Send Data ID : " & CDat(0))
-                            UpdateRecord("Pointages", CInt(CDat(0)), "Web", DateToDB(Now, True), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                            UpdateRecord("Pointages", CInt(CDat(0)), "Web", DateToDB(Now, True), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
                         End If
 
                     End If

@@ -148,7 +148,11 @@ Partial Public Class FrmMain
     Private Sub TextBox_Barcode_GotFocus(sender As Object, e As EventArgs) Handles TextBox_Barcode.GotFocus
         ' The caret is recreated each time the box gains focus, so it must be hidden again on
         ' every focus.
-        HideCaret(Me.TextBox_Barcode.Handle)
+        Try
+            HideCaret(Me.TextBox_Barcode.Handle)
+        Catch ex As EntryPointNotFoundException
+            ' user32 is not there under Mono: the caret stays.
+        End Try
     End Sub
 #End Region
 
@@ -288,6 +292,390 @@ Partial Public Class FrmMain
         Panel_Personnel.Refresh()
         ' Focus returns to the barcode box after the rebuild.
         BarcodeSet()
+    End Sub
+
+    ''' <summary>
+    ''' The start-up sequence. Runs once: the timer disables itself first so a later tick cannot
+    ''' repeat it.
+    ''' </summary>
+    Private Sub Timer_LoadForm_Tick(sender As Object, e As EventArgs) Handles Timer_LoadForm.Tick
+        Timer_LoadForm.Enabled = False
+        Main_HandleCreated(sender, e)
+        ' This workstation's ID (Network table, messages); set before Timer_First uses it.
+        IDComputer = ModPostVersion.GetID()
+        ' AppPath must exist before Network.xml is looked up or saved below.
+        If IO.Directory.Exists(AppPath) = False Then
+            MkDir(AppPath)
+        End If
+
+        ' Network.xml decides which folder every later step uses: AppPath can move to the shared
+        ' network folder, so all folder and file checks come after this block.
+        If IO.File.Exists(IO.Path.Combine(AppPath, "Network.xml")) Then
+            ModNetwork.Load()
+            ' The network folder is used only when network mode is on and a path is set.
+            If Networks.ActiveNetWork = True AndAlso If(Networks.NetWorkPath, "") <> String.Empty Then
+                AppPath = Networks.NetWorkPath
+                ' The database follows AppPath: in network mode every workstation opens the same Base.db3.
+                DataDB = IO.Path.Combine(AppPath, "Base.db3")
+                Log_Write("Mode Network")
+            Else
+                ' Without a usable network path, network mode is switched off and AppPath falls
+                ' back to the local folder.
+                Networks.ActiveNetWork = False
+                Networks.NetWorkPath = String.Empty
+                AppPath = LocalPath
+                Log_Write("Mode Nomal")
+            End If
+        Else
+            ' First start without Network.xml: the current AppPath is the local folder.
+            LocalPath = AppPath
+            ModNetwork.Save()
+        End If
+
+        If IO.Directory.Exists(IO.Path.Combine(AppPath, "PDF")) = False Then
+            MkDir(IO.Path.Combine(AppPath, "PDF"))
+        End If
+
+        If IO.Directory.Exists(IO.Path.Combine(AppPath, "Photos")) = False Then
+            MkDir(IO.Path.Combine(AppPath, "Photos"))
+            ' The first built-in image is the default employee photo.
+            ImagesAutre.Images(0).Save(IO.Path.Combine(AppPath, "Photos", "nobody.png"))
+        End If
+
+        ' Checked apart from the folder creation, so a deleted nobody.png is put back.
+        If IO.File.Exists(IO.Path.Combine(AppPath, "Photos", "nobody.png")) = False Then
+            ImagesAutre.Images(0).Save(IO.Path.Combine(AppPath, "Photos", "nobody.png"))
+        End If
+
+        If IO.Directory.Exists(IO.Path.Combine(AppPath, "Flags")) = False Then
+            MkDir(IO.Path.Combine(AppPath, "Flags"))
+            ' The built-in France flag first, then the shipped Flags folder over it.
+            ImageList_Pays.Images(0).Save(IO.Path.Combine(AppPath, "Flags", "France.png"))
+            My.Computer.FileSystem.CopyDirectory(IO.Path.Combine(Application.StartupPath, "Flags"), IO.Path.Combine(AppPath, "Flags"), True)
+        End If
+
+        If Not IO.Directory.Exists(IO.Path.Combine(AppPath, "Langage")) Then
+            MkDir(IO.Path.Combine(AppPath, "Langage"))
+        End If
+
+        ' French is written by ModLang.Save; the other languages are copied from the Other folder.
+        If IO.File.Exists(IO.Path.Combine(AppPath, "Langage", "Francais.xml")) = False Then
+            ModLang.Save("Francais")
+        End If
+
+        For Each NameLang As String In {"English.xml", "Portugues.xml", "Deutsch.xml", "Español.xml", "Italiano.xml", "Nederlands.xml"}
+            If IO.File.Exists(IO.Path.Combine(AppPath, "Langage", NameLang)) = False Then
+                My.Computer.FileSystem.CopyFile(IO.Path.Combine(Application.StartupPath, "Other", NameLang), IO.Path.Combine(AppPath, "Langage", NameLang), True)
+            End If
+        Next
+
+        For Each NamePP As String In {"PP-fr.txt", "PP-us.txt", "PP-es.txt", "PP-de.txt"}
+            If IO.File.Exists(IO.Path.Combine(AppPath, "Langage", NamePP)) = False Then
+                IO.File.Copy(IO.Path.Combine(Application.StartupPath, "Other", NamePP), IO.Path.Combine(AppPath, "Langage", NamePP), True)
+            End If
+        Next
+
+        ' token.json is a folder (the Google token store), not a file.
+        If Not IO.Directory.Exists(IO.Path.Combine(AppPath, "token.json")) Then
+            MkDir(IO.Path.Combine(AppPath, "token.json"))
+        End If
+
+        ' Images: the photos, sorted by file name, each shrunk to 64x64.
+        ImagesAutre.Images.Clear()
+        Dim Images As String() = IO.Directory.GetFiles(IO.Path.Combine(AppPath, "Photos"), "*.png")
+        Array.Sort(Images)
+        For i As Integer = 0 To Images.Length - 1
+            Dim NewImage As System.Drawing.Image = ResizeImage(System.Drawing.Image.FromFile(Images(i)), New System.Drawing.Size(64, 64), True)
+            ImagesAutre.Images.Add(NewImage)
+        Next
+
+        ' Pays: same index as ImageList_Pays; "United_Kingdom.png" gives "United Kingdom".
+        ImageList_Pays.Images.Clear()
+        Pays = IO.Directory.GetFiles(IO.Path.Combine(AppPath, "Flags"), "*.png")
+        For i As Integer = 0 To Pays.Length - 1
+            ImageList_Pays.Images.Add(System.Drawing.Image.FromFile(Pays(i)))
+            Dim NameFile As New IO.FileInfo(Pays(i))
+            Pays(i) = NameFile.Name
+            Pays(i) = Pays(i).Replace(".png", String.Empty).Replace("_", " ")
+        Next
+
+        ' A custom logo: the layout columns are set to 40/30/30 to make room for it.
+        If IO.File.Exists(IO.Path.Combine(AppPath, "logo.png")) Then
+            TableLayoutPanel_Main.ColumnStyles(1).Width = 40
+            TableLayoutPanel_Main.ColumnStyles(2).Width = 30
+            TableLayoutPanel_Main.ColumnStyles(3).Width = 30
+            Using fs As New IO.FileStream(IO.Path.Combine(AppPath, "logo.png"), IO.FileMode.Open, IO.FileAccess.Read)
+                PictureBox_Logo.Image = System.Drawing.Image.FromStream(fs)
+            End Using
+        End If
+
+        GC.Collect()
+
+        If IO.File.Exists(IO.Path.Combine(AppPath, "Theme.xml")) = False Then
+            My.Computer.FileSystem.CopyFile(IO.Path.Combine(Application.StartupPath, "Other", "Theme.xml"), IO.Path.Combine(AppPath, "Theme.xml"), True)
+        End If
+
+        ' Message.xml lives in LocalPath: each workstation keeps its own copy even in network mode.
+        If IO.File.Exists(IO.Path.Combine(LocalPath, "Message.xml")) = False AndAlso IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Other", "Message.xml")) = True Then
+            My.Computer.FileSystem.CopyFile(IO.Path.Combine(Application.StartupPath, "Other", "Message.xml"), IO.Path.Combine(LocalPath, "Message.xml"), True)
+        End If
+
+        ' Chargement des paramétres
+        ModParam.Load(AppPath)
+
+        ' Vérification si c'est une mise à jours du logiciel: "Version 1.84" gives 1.84, compared
+        ' with the version stored in the settings (written back at the end of this method).
+        If Convert.ToDecimal("Version 1.84".Replace("Version", String.Empty).Replace(".", String.Empty).Replace(",", String.Empty).Trim(), System.Globalization.CultureInfo.CurrentCulture) / 100 > Params.VersionLogiciel Then
+            Log_Write("New Version xml...")
+            ' The theme and language files that exist are deleted and recopied from this release.
+            If IO.File.Exists(IO.Path.Combine(AppPath, "Theme.xml")) = True Then
+                IO.File.Delete(IO.Path.Combine(AppPath, "Theme.xml"))
+                Application.DoEvents()
+                My.Computer.FileSystem.CopyFile(IO.Path.Combine(Application.StartupPath, "Other", "Theme.xml"), IO.Path.Combine(AppPath, "Theme.xml"), True)
+            End If
+
+            ' Création des langages
+            If IO.File.Exists(IO.Path.Combine(AppPath, "Langage", "Francais.xml")) = True Then
+                IO.File.Delete(IO.Path.Combine(AppPath, "Langage", "Francais.xml"))
+                Application.DoEvents()
+                ModLang.Save("Francais")
+            End If
+
+            For Each NameLang As String In {"English.xml", "Portugues.xml", "Deutsch.xml", "Español.xml", "Italiano.xml", "Nederlands.xml"}
+                If IO.File.Exists(IO.Path.Combine(AppPath, "Langage", NameLang)) = True Then
+                    IO.File.Delete(IO.Path.Combine(AppPath, "Langage", NameLang))
+                    Application.DoEvents()
+                    My.Computer.FileSystem.CopyFile(IO.Path.Combine(Application.StartupPath, "Other", NameLang), IO.Path.Combine(AppPath, "Langage", NameLang), True)
+                End If
+            Next
+        End If
+
+        ' Stored version newer than this program in network mode: another workstation has
+        ' already upgraded the shared data. Warn and carry on.
+        If Convert.ToDecimal("Version 1.84".Replace("Version", String.Empty).Replace(".", String.Empty).Replace(",", String.Empty).Trim(), System.Globalization.CultureInfo.CurrentCulture) / 100 < Params.VersionLogiciel AndAlso Networks.ActiveNetWork = True Then
+            Log_Write("No good Version Network...")
+            FrmSplashScreen.Fermeture()
+            FrmDialog.Texte = "Pointeuse " & Lang.NetworkNoGoodVersion
+            FrmDialog.Type = 8
+            FrmDialog.ShowDialog()
+            FrmDialog.Dispose()
+        End If
+
+        ' Chargement des themes après la copie du fichier; the first theme named Params.Theme is
+        ' applied (none matching leaves the colours as they are).
+        ModTheme.Load(AppPath)
+        For i As Integer = 0 To ModTheme.Themes.Count - 1
+            If Params.Theme = ModTheme.Themes(i).Name Then
+                ColorMenu = Color.FromArgb(ModTheme.Themes(i).ColorMenuBack)
+                ColorMenuText = Color.FromArgb(ModTheme.Themes(i).ColorMenuText)
+                ColorMenuSelect = Color.FromArgb(ModTheme.Themes(i).ColorMenuSelect)
+                ColorMenuSelectText = Color.FromArgb(ModTheme.Themes(i).ColorMenuSelectText)
+                ColorEnteteBack = Color.FromArgb(ModTheme.Themes(i).ColorEnteteBack)
+                ColorEnteteSep = Color.FromArgb(ModTheme.Themes(i).ColorEnteteSep)
+                ColorEnteteText = Color.FromArgb(ModTheme.Themes(i).ColorEnteteText)
+                ColorMainBack = Color.FromArgb(ModTheme.Themes(i).ColorMainBack)
+                ColorButtonBack = Color.FromArgb(ModTheme.Themes(i).ColorButtonBack)
+                ColorPointageNoWork = Color.FromArgb(ModTheme.Themes(i).ColorButton)
+                ColorPointageWork = Color.FromArgb(ModTheme.Themes(i).ColorButton1)
+                ColorPointagePause = Color.FromArgb(ModTheme.Themes(i).ColorButton2)
+                ColorPointageErreur = Color.FromArgb(ModTheme.Themes(i).ColorButton3)
+                ColorParamBack = Color.FromArgb(ModTheme.Themes(i).ColorParm)
+                ColorParamBackText = Color.FromArgb(ModTheme.Themes(i).ColorParmText)
+                ColorParamBackSub = Color.FromArgb(ModTheme.Themes(i).ColorParmSub)
+                ColorParamBackTextSub = Color.FromArgb(ModTheme.Themes(i).ColorParmSubText)
+                ColorButSelect = Color.FromArgb(ModTheme.Themes(i).ColorSelect)
+                ' A picture absent from the theme clears the old one.
+                If ModTheme.Themes(i).PictureOn IsNot Nothing Then
+                    PictureOn = ByteArrayToImage(ModTheme.Themes(i).PictureOn)
+                Else
+                    PictureOn = Nothing
+                End If
+                If ModTheme.Themes(i).PictureOff IsNot Nothing Then
+                    PictureOff = ByteArrayToImage(ModTheme.Themes(i).PictureOff)
+                Else
+                    PictureOff = Nothing
+                End If
+                If ModTheme.Themes(i).PictureCheck IsNot Nothing Then
+                    PictureCheck = ByteArrayToImage(ModTheme.Themes(i).PictureCheck)
+                Else
+                    PictureCheck = Nothing
+                End If
+                If ModTheme.Themes(i).PictureUnCheck IsNot Nothing Then
+                    PictureUnCheck = ByteArrayToImage(ModTheme.Themes(i).PictureUnCheck)
+                Else
+                    PictureUnCheck = Nothing
+                End If
+                If ModTheme.Themes(i).PictureDay IsNot Nothing Then
+                    PictureDay = ByteArrayToImage(ModTheme.Themes(i).PictureDay)
+                Else
+                    PictureDay = Nothing
+                End If
+                If ModTheme.Themes(i).PictureNight IsNot Nothing Then
+                    PictureNight = ByteArrayToImage(ModTheme.Themes(i).PictureNight)
+                Else
+                    PictureNight = Nothing
+                End If
+
+                ' Applies the new colours to the header and main panels.
+                Main_HandleCreated(sender, e)
+                Exit For
+            End If
+        Next
+
+        ' Chargement du langage
+        ModLang.Load(Params.Langage)
+        TextSizeLabel(Label_Main_Titre, 22, Lang.TitreSoftware, 8)
+        Text = Lang.TitreSoftware
+        Label_Bas.Text = Lang.Texte_Bas
+        TextSizeLabel(Label_Time, 22, Format(Now, "HH:mm:ss - dd MMMM yyyy"), 8)
+        PictureBox_Reduce.Visible = Params.AppReduce
+
+        ' Création s'il n'existe pas de la base de données
+        If IO.File.Exists(DataDB) = False Then
+            ' The splash is closed before any modal dialog.
+            FrmSplashScreen.Fermeture()
+            ' FirtsRun tells a fresh install from a database that vanished on a set-up system.
+            If Params.FirtsRun = True Then
+                FrmFirtsRun.ShowDialog()
+                FrmFirtsRun.Dispose()
+                ' The wizard may change the language.
+                TextSizeLabel(Label_Main_Titre, 22, Lang.TitreSoftware, 8)
+                Label_Bas.Text = Lang.Texte_Bas
+                Text = Lang.TitreSoftware
+                Params.FirtsRun = False
+                Dim NoRestore As Boolean = True
+                Dim OldData As String = IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "TELBELIX", "Time Clock")
+                ' Old data in the Documents folder is offered once; RecupStore is set whatever the answer.
+                If IO.File.Exists(IO.Path.Combine(OldData, "Base.db3")) = True AndAlso Params.RecupStore = False Then
+                    FrmDialog.Texte = Lang.RecupStore
+                    FrmDialog.Type = 5
+                    FrmDialog.ShowDialog()
+                    If FrmDialog.DialogResult = DialogResult.OK Then
+                        FrmDialog.Dispose()
+                        NoRestore = False
+                        Try
+                            My.Computer.FileSystem.CopyFile(IO.Path.Combine(OldData, "Base.db3"), IO.Path.Combine(AppPath, "Base.db3"), True)
+                            My.Computer.FileSystem.CopyDirectory(IO.Path.Combine(OldData, "Photos"), IO.Path.Combine(AppPath, "Photos"), True)
+                            My.Computer.FileSystem.CopyDirectory(IO.Path.Combine(OldData, "PDF"), IO.Path.Combine(AppPath, "PDF"), True)
+                            Application.DoEvents()
+                        Catch ex As Exception
+                            FrmDialog.Type = 2
+                            FrmDialog.Texte = Lang.WarningRestore & vbCrLf & Lang.Contact_Tech
+                            FrmDialog.ShowDialog()
+                            FrmDialog.Dispose()
+                            Log_Write("Erreur Restore Demo Data : " & ex.Message)
+                        End Try
+
+                        ' Restored data may come from an older schema (the version upgrade below
+                        ' also runs on a first start).
+                        ModSQLite.MakeTable("Network", "IDComputer Text,  Etat BIT")
+                        ModSQLite.AddChampTable("Personnels", "Service TEXT")
+                        ModSQLite.AddChampTable("Personnels", "Barcode TEXT")
+                        ModSQLite.AddChampTable("Personnels", "Email TEXT")
+                        ModSQLite.AddChampTable("Personnels", "DateRapport DATETIME")
+                        ModSQLite.AddChampTable("Pointages", "Web DATETIME")
+                        ModSQLite.AddChampTable("Personnels", "Web DATETIME")
+                    Else
+                        FrmDialog.Dispose()
+                        NoRestore = True
+                    End If
+
+                    Params.RecupStore = True
+                End If
+
+                ' Nothing restored: OK copies the shipped demo database, any other answer
+                ' creates an empty one.
+                If NoRestore Then
+                    FrmDialog.Texte = Lang.DemoBD
+                    FrmDialog.Type = 5
+                    FrmDialog.ShowDialog()
+                    If FrmDialog.DialogResult = DialogResult.OK Then
+                        My.Computer.FileSystem.CopyFile(IO.Path.Combine(Application.StartupPath, "Other", "Base.db3"), IO.Path.Combine(AppPath, "Base.db3"), True)
+                    Else
+                        ModSQLite.MakeDb()
+                    End If
+
+                    FrmDialog.Dispose()
+                End If
+            Else
+                ' Not a first run: a missing database is an error and a local backup is offered.
+                FrmDialog.Texte = Lang.Erreur_DataBase & vbCrLf & Lang.DataBaseRescu
+                FrmDialog.Type = 0
+                FrmDialog.ShowDialog()
+                If FrmDialog.DialogResult = DialogResult.OK Then
+                    FrmDialog.Dispose()
+                    FrmRecupSauvegarde.NameFile = "Base.db3"
+                    FrmRecupSauvegarde.ShowDialog()
+                    If FrmRecupSauvegarde.DialogResult = DialogResult.OK Then
+                        ' The chosen backup (AppPath\SauveLocal) is restored into AppPath.
+                        RestorLocal(IO.Path.Combine(AppPath, "SauveLocal", FrmRecupSauvegarde.NameFile), AppPath)
+                        ModSQLite.MakeTable("Network", "IDComputer Text,  Etat BIT")
+                        ModSQLite.AddChampTable("Personnels", "Service TEXT")
+                        ModSQLite.AddChampTable("Personnels", "Barcode TEXT")
+                        ModSQLite.AddChampTable("Personnels", "Email TEXT")
+                        ModSQLite.AddChampTable("Personnels", "DateRapport DATETIME")
+                        ModSQLite.AddChampTable("Pointages", "Web DATETIME")
+                        ModSQLite.AddChampTable("Personnels", "Web DATETIME")
+                        ModSQLite.AddChampTable("Personnels", "Fingerprint TEXT")
+                    Else
+                        ' Cancelling the backup choice falls back to an empty database.
+                        ModSQLite.MakeDb()
+                        ModSQLite.UpdateTable()
+                        ModSQLite.AddChampTable("Personnels", "Fingerprint TEXT")
+                    End If
+
+                    FrmRecupSauvegarde.Dispose()
+                Else
+                    FrmDialog.Dispose()
+                    ModSQLite.MakeDb()
+                    ModSQLite.UpdateTable()
+                    ModSQLite.AddChampTable("Personnels", "Fingerprint TEXT")
+                End If
+            End If
+        End If
+
+        ' Creation et modification des champs de la base de donnée (once per new version; also
+        ' on a first start, where the stored version is 0).
+        If Convert.ToDecimal("Version 1.84".Replace("Version", String.Empty).Replace(".", String.Empty).Replace(",", String.Empty).Trim(), System.Globalization.CultureInfo.CurrentCulture) / 100 > Params.VersionLogiciel Then
+            Log_Write("New Version DB...")
+            ' UpdateTable adds the tables and columns of the older upgrade (Network, Service,
+            ' Barcode, Email, DateRapport, Web) and the newer ones (Agenda, Holidays, Type,
+            ' WebPoint, Picture). It rebuilds Personnels and drops the columns it does not list,
+            ' so Fingerprint is added after it.
+            ModSQLite.UpdateTable()
+            ModSQLite.AddChampTable("Personnels", "Fingerprint TEXT")
+            ' Installs from before 1.71 with web data: when DelDataWeb succeeds, the Web marks
+            ' are cleared so every record is sent again.
+            If Params.ActiveWebData AndAlso Convert.ToDouble(Params.VersionLogiciel) < 1.71 Then
+                If ModPostVersion.DelDataWeb() Then
+                    Log_Write("Delete Data Web New Version...")
+                    ModSQLite.UpdateRecordWhere("Pointages", "Web", String.Empty, "*")
+                    ModSQLite.UpdateRecordWhere("Personnels", "Web", String.Empty, "*")
+                End If
+            End If
+
+            ' Files that installs older than 1.75 may still hold.
+            If Convert.ToDouble(Params.VersionLogiciel) < 1.75 Then
+                If IO.File.Exists(IO.Path.Combine(AppPath, "Langage", "doc.rtf")) = True Then
+                    My.Computer.FileSystem.DeleteFile(IO.Path.Combine(AppPath, "Langage", "doc.rtf"))
+                End If
+
+                If IO.File.Exists(IO.Path.Combine(AppPath, "Langage", "中国简约.xml")) = True Then
+                    My.Computer.FileSystem.DeleteFile(IO.Path.Combine(AppPath, "Langage", "中国简约.xml"))
+                End If
+            End If
+        End If
+
+        ' Version des paramétres du logiciel
+        Params.VersionLogiciel = Convert.ToDecimal("Version 1.84".Replace("Version", String.Empty).Replace(".", String.Empty).Replace(",", String.Empty).Trim(), System.Globalization.CultureInfo.CurrentCulture) / 100
+        ' The background timers and the licence check start once the database and settings are ready.
+        Timer_Baterry.Enabled = Params.ActiveBatteryLevel
+        Timer_First.Enabled = True
+        If BackgroundWorker_CheckLicence.IsBusy = False Then
+            BackgroundWorker_CheckLicence.RunWorkerAsync()
+        End If
+
+        Application.DoEvents()
     End Sub
 
 End Class

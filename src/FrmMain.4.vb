@@ -75,7 +75,7 @@ Partial Public Class FrmMain
 
             FrmLogin.ShowDialog()
 
-            If FrmLogin.Pass = Decrypt("<MASTER_PASSWORD_CIPHERTEXT>", "<ENCRYPTION_KEY>") OrElse FrmLogin.Pass = Decrypt(Pass_User, "") Then
+            If FrmLogin.Pass <> String.Empty AndAlso (FrmLogin.Pass = Decrypt("<MASTER_PASSWORD_CIPHERTEXT>", "<ENCRYPTION_KEY>") OrElse FrmLogin.Pass = Decrypt(Pass_User, "")) Then
                 FrmLogin.Dispose()
                 Test_Pass = True
             Else
@@ -116,8 +116,8 @@ Partial Public Class FrmMain
 
                         If Bouton.IdPause <> -1 Then
 
-                            UpdateRecord("Pointages", CStr(Bouton.IdPause), "Fin", DateToDB(Now, True), "Etat", CStr(False), "Type", CStr(Statut_User), "Designation", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
-                            UpdateRecord("Personnels", CStr(Bouton.Tag), "Statuts", CStr(1), "IDPause", CStr(-1), "DebPause", String.Empty, "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                            UpdateRecord("Pointages", CStr(Bouton.IdPause), "Fin", DateToDB(Now, True), "Etat", CStr(False), "Type", CStr(Statut_User), "Designation", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                            UpdateRecord("Personnels", CStr(Bouton.Tag), "Statuts", CStr(1), "IDPause", CStr(-1), "DebPause", String.Empty, "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
 
                             If Networks.ActiveGoogle Then
                                 UpdateCalendar(Bouton.Text1, Statut_User, CDate(SelectRecord("Pointages", "ID", CStr(Bouton.IdPause), "=", "Debut", "*", "", "", "=", "", "", "", "", "")), Now)
@@ -189,8 +189,8 @@ Partial Public Class FrmMain
                                     FrmClavierTexte.Dispose()
                             End Select
 
-                            UpdateRecord("Pointages", CStr(Bouton.IdPointage), "Fin", Fin_Pointage, "Etat", CStr(False), "Type", CStr(Statut_User), "Designation", Commentaire, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
-                            UpdateRecord("Personnels", CStr(Bouton.Tag), "Statuts", CStr(0), "IDPoint", CStr(-1), "IDPause", CStr(-1), "DebPause", String.Empty, "DebPointage", String.Empty, "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                            UpdateRecord("Pointages", CStr(Bouton.IdPointage), "Fin", Fin_Pointage, "Etat", CStr(False), "Type", CStr(Statut_User), "Designation", Commentaire, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                            UpdateRecord("Personnels", CStr(Bouton.Tag), "Statuts", CStr(0), "IDPoint", CStr(-1), "IDPause", CStr(-1), "DebPause", String.Empty, "DebPointage", String.Empty, "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
 
                             If Networks.ActiveGoogle Then
                                 UpdateCalendar(Bouton.Text1, Statut_User, CDate(SelectRecord("Pointages", "ID", CStr(Bouton.IdPointage), "=", "Debut", "*", "", "", "=", "", "", "", "", "")), Heure_Fin)
@@ -233,14 +233,14 @@ Partial Public Class FrmMain
                                 Bouton.Text2 = Lang.Debut_Travail & " : " & Now.ToShortTimeString
                                 Bouton.BackColor = ColorPointageWork
 
-                                UpdateRecord("Personnels", CStr(Bouton.Tag), "IDPoint", CStr(IDPointage), "IDPause", CStr(-1), "DebPointage", Bouton.Text2, "DebPause", String.Empty, "Statuts", CStr(1), "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                                UpdateRecord("Personnels", CStr(Bouton.Tag), "IDPoint", CStr(IDPointage), "IDPause", CStr(-1), "DebPointage", Bouton.Text2, "DebPause", String.Empty, "Statuts", CStr(1), "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
 
                             Case 2 'Début Pause
                                 Bouton.IdPause = IDPointage
                                 Bouton.Text2 = Lang.Debut_Pause & " : " & Now.ToShortTimeString
                                 Bouton.BackColor = ColorPointagePause
 
-                                UpdateRecord("Personnels", CStr(Bouton.Tag), "IDPause", CStr(IDPointage), "DebPause", Bouton.Text2, "Statuts", CStr(2), "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+                                UpdateRecord("Personnels", CStr(Bouton.Tag), "IDPause", CStr(IDPointage), "DebPause", Bouton.Text2, "Statuts", CStr(2), "Web", String.Empty, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
 
                         End Select
                     Else
@@ -421,8 +421,8 @@ Partial Public Class FrmMain
                                 End With
                                 nb_Bouton += 1
                             End If
-                            nb_Record += 1
                         End If
+                        nb_Record += 1
                     Loop
                 End Using
             End Using
@@ -471,7 +471,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private ZkFinger As AxZKFPEngX
+    Private ZkFinger As New AxZKFPEngX
 
     Private ZkMenoire As Double
 

@@ -290,5 +290,368 @@ Partial Public Class FrmMain
     Private Sub BackgroundWorker_DeleteTemps_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker_DeleteTemps.DoWork
         DeleteFTPMails()
     End Sub
+
+    ''' <summary>
+    ''' Stops every timer and monitor first so no tick can start new background work while the
+    ''' loops below wait for the running workers to drain.
+    ''' </summary>
+    Private Sub Main_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        Timer_Baterry.Enabled = False
+        Timer_First.Enabled = False
+        Timer_Hour.Enabled = False
+        Timer_Network.Enabled = False
+        Timer_Internet.Enabled = False
+        LanConnection_Check.Scan = False
+        Meteo1.EnableMeteo = False
+        ' DoEvents keeps the message loop pumping, so each worker's RunWorkerCompleted handler
+        ' (UI thread) can still run and clear IsBusy.
+        If BackgroundWorker_CheckLicence.IsBusy Then
+            Do While BackgroundWorker_CheckLicence.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+        If BackgroundWorker_Baterry.IsBusy Then
+            Do While BackgroundWorker_Baterry.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+        If BackgroundWorker_Update.IsBusy Then
+            Do While BackgroundWorker_Update.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+        If BackgroundWorker_DeleteTemps.IsBusy Then
+            Do While BackgroundWorker_DeleteTemps.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+        If BackgroundWorker_RapportForUser.IsBusy Then
+            Do While BackgroundWorker_RapportForUser.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+        If BackgroundWorker_RapportUser.IsBusy Then
+            Do While BackgroundWorker_RapportUser.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+        If BackgroundWorker_RapportGlobal.IsBusy Then
+            Do While BackgroundWorker_RapportGlobal.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+        If BackgroundWorker_DataWeb.IsBusy Then
+            ' Only this worker is asked to cancel; the others are waited on until they finish.
+            BackgroundWorker_DataWeb.CancelAsync()
+            Do While BackgroundWorker_DataWeb.IsBusy
+                Application.DoEvents()
+            Loop
+        End If
+
+        ' Web backup on close: paid licences only, when enabled, online, not closing through
+        ' CloseSoft, and due (last backup + DelaisBackupWeb days already past).
+        If Licence = 2 Or Licence = 1 Or Licence = 3 Or Licence = 4 Then
+            If Params.ActiveBackupWeb And Internet And Not CloseSoft Then
+                If Params.BackupWeb.AddDays(Params.DelaisBackupWeb) < Now Then
+                    FrmSaveBackup.BackupDirectory = AppPath
+                    FrmSaveBackup.BackupDelete = False
+                    FrmSaveBackup.ShowDialog()
+                    FrmSaveBackup.Dispose()
+                    Params.BackupWeb = Now
+                End If
+            End If
+        End If
+
+        ' Saved last, after every worker has stopped.
+        ModNetwork.Save()
+        ModParam.Save(AppPath)
+    End Sub
+
+    ''' <summary>
+    ''' Applies the theme colours to the header and main panels. Called again after the settings
+    ''' and the theme load so colour changes show without a restart.
+    ''' </summary>
+    Private Sub Main_HandleCreated(sender As Object, e As EventArgs) Handles MyBase.HandleCreated
+        Panel_Entete1.BackColor = ColorEnteteBack
+        Panel_Entete2.BackColor = ColorEnteteBack
+        Panel_Entete3.BackColor = ColorEnteteBack
+        Panel_Entete4.BackColor = ColorEnteteBack
+        Panel_BackControl.BackColor = ColorEnteteBack
+        Panel_Separator.BackColor = ColorEnteteSep
+        Meteo1.BackColor = Color.WhiteSmoke
+        Meteo1.ForeColor = Color.Black
+        Label_Bas.BackColor = ColorEnteteBack
+        Label_Bas.ForeColor = ColorEnteteText
+        PictureBox_Network.BackColor = ColorEnteteBack
+        Label_Main_Titre.BackColor = ColorEnteteBack
+        Label_Main_Titre.ForeColor = ColorEnteteText
+        Label_Time.BackColor = ColorEnteteBack
+        Label_Time.ForeColor = ColorEnteteText
+        LanConnection_Check.BackColor = Color.WhiteSmoke
+        TableLayoutPanel_Info.BackColor = ColorEnteteBack
+        PictureBox_Logo.BackColor = ColorEnteteBack
+        Panel_Personnel.BackColor = ColorMainBack
+        TableLayoutPanel_Main.BackColor = ColorMainBack
+        TextBox_Barcode.BackColor = ColorMainBack
+        ' Fore colour equals back colour, so scanned badge text stays invisible.
+        TextBox_Barcode.ForeColor = ColorMainBack
+        BProgBar_Web.BackColor = ColorEnteteBack
+        PictureBox_SendWeb.BackColor = ColorEnteteBack
+    End Sub
+
+    Private Sub Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Timer_LoadForm.Enabled = True
+        ' Rounds the control panel with a radius of half its height.
+        TableLayoutPanel_Control.Region = ClassShape.RoundedRegion(TableLayoutPanel_Control.Size, CSng(TableLayoutPanel_Control.Height / 2.0), ClassShape.Corner.None)
+        Application.DoEvents()
+    End Sub
+
+    Private Sub PictureBox_About_Click(sender As Object, e As EventArgs) Handles PictureBox_About.Click
+        ' The clock timer is paused while a modal form is open.
+        Timer_Hour.Enabled = False
+        FrmAbout.ShowDialog()
+        FrmAbout.Dispose()
+        ' The registration may have changed in the About form.
+        If Not BackgroundWorker_CheckLicence.IsBusy Then
+            BackgroundWorker_CheckLicence.RunWorkerAsync()
+        End If
+        Timer_Hour.Enabled = True
+        UseLogiciel = Now
+        BarcodeSet()
+        If CloseSoft Then Close()
+    End Sub
+
+    Private Sub PictureBox_End_Click(sender As Object, e As EventArgs) Handles PictureBox_End.Click
+        ' Saves locally and then closes the application.
+        SauveLocal("", False)
+        Close()
+    End Sub
+
+    Private Sub PictureBox_Reduce_Click(sender As Object, e As EventArgs) Handles PictureBox_Reduce.Click
+        WindowState = FormWindowState.Minimized
+    End Sub
+
+    Private Sub PictureBox_Registre_Click(sender As Object, e As EventArgs) Handles PictureBox_Registre.Click
+        FrmRegistration.ShowDialog()
+        FrmRegistration.Dispose()
+    End Sub
+
+    Private Sub PictureBox_Data_Click(sender As Object, e As EventArgs) Handles PictureBox_Data.Click
+        Timer_Hour.Enabled = False
+        ' Not registered: no statistics, the registration prompt and About open instead.
+        If Not NotRegist Then
+            FrmLogin.ShowDialog()
+            ' An empty password means the login was cancelled: back to the board.
+            If FrmLogin.Pass = String.Empty Then
+                FrmLogin.Dispose()
+            ElseIf FrmLogin.Pass = Decrypt("ENCRYPTED_MASTER_PASSWORD_PLACEHOLDER", "CRYPTO_KEY_PLACEHOLDER") Or FrmLogin.Pass = Decrypt(Params.Password_Master, "ENCRYPTION_KEY_PLACEHOLDER") Then
+                ' The built-in master password and the configured one are both accepted.
+                FrmLogin.Dispose()
+                FrmStatistique.ShowDialog()
+                FrmStatistique.Dispose()
+            Else
+                FrmLogin.Dispose()
+            End If
+        Else
+            FrmDialog.Type = 3
+            FrmDialog.Texte = Lang.Registration0 & vbCrLf & Lang.Registration1 & vbCrLf & Lang.Registration2
+            FrmDialog.ShowDialog()
+            FrmDialog.Dispose()
+            FrmAbout.ShowDialog()
+            FrmAbout.Dispose()
+        End If
+
+        Timer_Hour.Enabled = True
+        UseLogiciel = Now
+        BarcodeSet()
+    End Sub
+
+    Private Sub PictureBox_Parametre_Click(sender As Object, e As EventArgs) Handles PictureBox_Parametre.Click
+        If Not NotRegist Then
+            Timer_Hour.Enabled = False
+            FrmLogin.ShowDialog()
+            ' Same login rule as for statistics: an empty entry means cancel.
+            If FrmLogin.Pass <> String.Empty Then
+                If FrmLogin.Pass = Decrypt("ENCRYPTED_MASTER_PASSWORD_PLACEHOLDER", "CRYPTO_KEY_PLACEHOLDER") Or FrmLogin.Pass = Decrypt(Params.Password_Master, "ENCRYPTION_KEY_PLACEHOLDER") Then
+                    FrmLogin.Dispose()
+                    ' The staff tiles are cleared before the settings open and rebuilt afterwards.
+                    Panel_Personnel.Controls.Clear()
+                    FrmParametre.ShowDialog()
+                    ' After a restart or close request nothing is rebuilt; the close happens below.
+                    If Not AppRestart And Not CloseSoft Then
+                        FrmParametre.Dispose()
+                        Label_Bas.Text = Lang.Texte_Bas
+                        LanConnection_Check.Scan = Params.ActiveCheckLan
+                        PictureBox_Baterry.Image = Nothing
+                        ' -2 forces the next battery tick to redraw the icon.
+                        oldBaterry = -2
+                        Timer_Baterry.Enabled = Params.ActiveBatteryLevel
+                        Meteo1.EnableMeteo = Params.ActiveMeteo
+                        Meteo1.EnableViewWindowDetail = Params.ActiveMeteoDetail
+                        Meteo1.Langage = Lang.CodeLang
+
+                        ' With a logo the columns split 40/30/30; without one the logo column
+                        ' shrinks to 1.
+                        If PictureBox_Logo.Image IsNot Nothing Then
+                            TableLayoutPanel_Main.ColumnStyles(1).Width = 40
+                            TableLayoutPanel_Main.ColumnStyles(2).Width = 30
+                            TableLayoutPanel_Main.ColumnStyles(3).Width = 30
+                        Else
+                            TableLayoutPanel_Main.ColumnStyles(1).Width = 50
+                            TableLayoutPanel_Main.ColumnStyles(2).Width = 1
+                            TableLayoutPanel_Main.ColumnStyles(3).Width = 49
+                        End If
+
+                        TextSizeLabel(Label_Main_Titre, 22, Lang.TitreSoftware)
+                        PictureBox_SendWeb.Visible = Params.ActiveWebData
+                        PictureBox_Reduce.Visible = Params.AppReduce
+                        If Params.ActiveService Then
+                            ' Row 5 holds the service buttons (0 height when services are off).
+                            TableLayoutPanel_Main.RowStyles(5).Height = 100
+                            Aff_Bouton_Service()
+                            Panel_Service.Controls(0).BackColor = ColorButSelect
+                            Panel_Service.Controls(0).ForeColor = Color.Black
+                            Aff_Bouton_Personnel()
+                        Else
+                            TableLayoutPanel_Main.RowStyles(5).Height = 0
+                            Panel_Service.Controls.Clear()
+                            Aff_Bouton_Personnel()
+                        End If
+                        Timer_Hour.Enabled = True
+                        UseLogiciel = Now
+                        ' Delays the next web data send by a full DelayWebData interval.
+                        LastSendData = Now
+                        BarcodeSet()
+
+                        ' Reapplies the theme colours, which may have changed in the settings.
+                        Main_HandleCreated(sender, e)
+                    Else
+                        FrmParametre.Dispose()
+                    End If
+                Else
+                    FrmLogin.Dispose()
+                    Timer_Hour.Enabled = True
+                End If
+                If CloseSoft Then Close()
+            Else
+                ' Cancelled: back to the board.
+                FrmLogin.Dispose()
+                Timer_Hour.Enabled = True
+            End If
+        Else
+            FrmDialog.Type = 3
+            FrmDialog.Texte = Lang.Registration1 & vbCrLf & Lang.Registration2
+            FrmDialog.ShowDialog()
+            FrmDialog.Dispose()
+            FrmAbout.ShowDialog()
+            FrmAbout.Dispose()
+        End If
+    End Sub
+
+    ''' <summary>One-shot timer started at the end of Timer_LoadForm_Tick; disables itself at once.</summary>
+    Private Sub Timer_First_Tick(sender As Object, e As EventArgs) Handles Timer_First.Tick
+        Timer_First.Enabled = False
+        ' On first run the setup wizard replaces the messages check, and the texts are reloaded
+        ' in the language it chose.
+        If Params.FirtsRun Then
+            FrmFirtsRun.ShowDialog()
+            FrmFirtsRun.Dispose()
+            TextSizeLabel(Label_Main_Titre, 22, Lang.TitreSoftware)
+            Label_Bas.Text = Lang.Texte_Bas
+            Text = Lang.TitreSoftware
+        ElseIf File.Exists(Path.Combine(LocalPath, "Message.xml")) AndAlso Licence > 0 Then
+            ModMessagerie.Load(LocalPath)
+            ' Keeps only unread messages for this software, for this computer or for all
+            ' computers (empty IDComputer), in the current language.
+            ModMessagerie.Messages.RemoveAll(Function(M) M.Logiciel <> "Pointeuse")
+            ModMessagerie.Messages.RemoveAll(Function(M) M.IDComputer <> String.Empty AndAlso M.IDComputer <> IDComputer)
+            ModMessagerie.Messages.RemoveAll(Function(M) M.Langage <> Params.Langage)
+            ModMessagerie.Messages.RemoveAll(Function(M) M.View)
+
+            If ModMessagerie.Messages.Count > 0 Then
+                ' FrmMess holds back the temp cleanup and update check in Timer_Internet_Tick.
+                FrmMess = True
+                FrmMessages.ShowDialog()
+                FrmMessages.Dispose()
+                FrmMess = False
+            End If
+        End If
+
+        If Networks.ActiveNetWork Then
+            ' NetWorkCheck is in minutes; 0 turns polling off.
+            If Networks.NetWorkCheck = 0 Then
+                Timer_Network.Enabled = False
+            Else
+                Timer_Network.Interval = Networks.NetWorkCheck * 60000
+                Timer_Network.Enabled = True
+            End If
+
+            ' This computer needs a row in the Network table for Timer_Network_Tick to read.
+            If Not TestRecord("Network", "IDComputer", IDComputer) Then
+                InsertRecord("Network", "IDComputer", IDComputer, "Etat", False.ToString())
+            End If
+
+            PictureBox_Network.Visible = True
+        Else
+            Timer_Network.Enabled = False
+            PictureBox_Network.Visible = False
+        End If
+
+        If Params.ActiveService Then
+            TableLayoutPanel_Main.RowStyles(5).Height = 100
+            Aff_Bouton_Service()
+            Panel_Service.Controls(0).BackColor = ColorButSelect
+            Panel_Service.Controls(0).ForeColor = Color.Black
+            Aff_Bouton_Personnel()
+        Else
+            Panel_Service.Controls.Clear()
+            TableLayoutPanel_Main.RowStyles(5).Height = 0
+            Aff_Bouton_Personnel()
+        End If
+
+        If Params.ActiveFingerprint Then Initscanner()
+
+        LanConnection_Check.Scan = Params.ActiveCheckLan
+        If Params.ActiveCheckLan Then
+            Internet = LanConnection_Check.InternetConnection
+        Else
+            Internet = CheckForInternetConnection()
+        End If
+        PictureBox_Internet.Visible = Internet
+        PictureBox_SendWeb.Visible = Params.ActiveWebData
+        BProgBar_Web.Visible = False
+        Meteo1.Langage = Lang.CodeLang
+        Meteo1.EnableViewWindowDetail = Params.ActiveMeteoDetail
+        ' Places the weather detail window 330 px in from the right edge of the form.
+        Meteo1.DeltaLeft = Width - 330
+        Meteo1.EnableMeteo = Params.ActiveMeteo
+    End Sub
+
+    Private Sub Button_Regist_Click(sender As Object, e As EventArgs) Handles Button_Regist.Click
+        Dim Texte As String
+        Dim Str As String = DateDiff(DateInterval.Day, Now, DateFinRegist) & " Licence Days"
+        Select Case Licence
+            Case Licences.DemoNotRegister
+                Texte = Lang.Licence & " " & Lang.DemoNotRegister
+            Case Licences.DemoRegister
+                Texte = Lang.Licence & " " & Lang.DemoRegister
+            Case Licences.RegisterYear
+                Texte = Lang.Licence & " " & Lang.RegisterYear
+            Case Licences.RegisterMonth
+                Texte = Lang.Licence & " " & Lang.RegisterMonth
+            Case Licences.Test
+                Texte = Lang.Licence & " Test"
+            Case Licences.RegisterAll
+                Texte = Lang.Licence & " " & Lang.RegisterAll
+                Str = ""
+            Case Else
+                Texte = Lang.Licence & " ???"
+                Str = ""
+        End Select
+        FrmDialog.Type = 1
+        FrmDialog.Texte = Texte & vbCrLf & Str
+        FrmDialog.ShowDialog()
+        FrmDialog.Dispose()
+    End Sub
 End Class
 End Namespace

@@ -15,6 +15,11 @@ Namespace BelbeFen
 Module ModPDF
     Const FontName As String = "Segoe UI Light"
 
+    ' PDFsharp's Core build finds no font without a resolver; installed once, before the first report.
+    Sub New()
+        If GlobalFontSettings.FontResolver Is Nothing Then GlobalFontSettings.FontResolver = New ClassFontResolver()
+    End Sub
+
     ''' <summary>
     ''' Per-user report with one section per week (TypeTime 0) or per calendar month (any other
     ''' value) between Date_Debut and Date_Fin. User is matched as a name substring, not an ID. Each
@@ -32,11 +37,11 @@ Module ModPDF
                 Dim L_PosWith As Integer = 0
 
 
-                L_Gfx.DrawString(Params.Company, New Font(FontName, 18, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Params.Company, New XFont(FontName, 18, XFontStyleEx.Bold), XBrushes.Black, L_PosX, L_PosY)
                 ' The date is placed at x 400 on the same line as the company name. L_PosX is set
                 ' back to 15 before the first table.
                 L_PosX = 400
-                L_Gfx.DrawString(Lang.DateName & " : " & Now.ToLongDateString, New Font(FontName, 10, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Lang.DateName & " : " & Now.ToLongDateString, New XFont(FontName, 10, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
 
                 Dim NumberOfWeek() As DateTime
                 Dim NumberOfWeekFin() As DateTime
@@ -48,10 +53,10 @@ Module ModPDF
                     ReDim NumberOfWeek(Math.Ceiling(DateDiff(DateInterval.Day, Date_Debut, Date_Fin) / 7))
                     ReDim NumberOfWeekFin(Math.Ceiling(DateDiff(DateInterval.Day, Date_Debut, Date_Fin) / 7))
                     For i As Integer = 0 To NumberOfWeek.Count - 1
-                        ' Subtracts DayOfWeek - 1 days, with DayOfWeek counting Sunday as 0. For a
+                        ' Goes back (DayOfWeek + 6) Mod 7 days, DayOfWeek counting Sunday as 0. For a
                         ' Wednesday (3) that is 2 days back to Monday. Week i then starts i * 7
                         ' days later.
-                        NumberOfWeek(i) = Date_Debut.AddDays(-Date_Debut.DayOfWeek + 1).AddHours(-Now.Hour).AddMinutes(-Now.Minute).AddDays(i * 7)
+                        NumberOfWeek(i) = Date_Debut.AddDays(-((Date_Debut.DayOfWeek + 6) Mod 7)).AddHours(-Date_Debut.Hour).AddMinutes(-Date_Debut.Minute).AddDays(i * 7)
                         ' AddHours(23 - Hour) and AddMinutes(59 - Minute) lift the time to 23:59
                         ' on the sixth day after the week start, so a week starting Monday 00:00
                         ' ends Sunday 23:59. Seconds are carried over from the start value.
@@ -120,19 +125,19 @@ Module ModPDF
                         L_PosX = 15
                         L_PosY += 15
                         L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 40))
-                        L_Gfx.DrawString(User, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
-                        L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY + 20, TotalColWith, 20), XStringFormats.Center)
+                        L_Gfx.DrawString(User, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                        L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Regular), XBrushes.Black, New XRect(L_PosX, L_PosY + 20, TotalColWith, 20), XStringFormats.Center)
                         ' The label box starts 30 units before TotalColWith and is 60 wide. With a
                         ' 560-wide table its centre sits at x 560, near the right end of the
                         ' table, which runs from 15 to 575.
-                        L_Gfx.DrawString(Lang.Page & " 1", New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 40), XStringFormats.Center)
+                        L_Gfx.DrawString(Lang.Page & " 1", New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 40), XStringFormats.Center)
                         L_PosY += 45
 
                         L_PosXChange = 0
                         For i As Integer = 0 To MaxCol
                             L_PosWith = ColWith(i)
                             L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                            L_Gfx.DrawString(TCol(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                            L_Gfx.DrawString(TCol(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                             L_PosXChange += L_PosWith
                         Next
                         L_PosY += 20
@@ -210,13 +215,13 @@ Module ModPDF
                                     L_PosWith = ColWith(k)
                                     Select Case ColType(k)
                                         Case 0
-                                            L_Gfx.DrawString(LigneIn(k), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                            L_Gfx.DrawString(LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                         Case 1
-                                            L_Gfx.DrawString(" " & LigneIn(k), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                            L_Gfx.DrawString(" " & LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                         Case 2
-                                            L_Gfx.DrawString(GropString(LigneIn(k), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(k), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                            L_Gfx.DrawString(GropString(LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(k), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                         Case 3
-                                            L_Gfx.DrawString(GropString(" " & LigneIn(k), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(k), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                            L_Gfx.DrawString(GropString(" " & LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(k), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                     End Select
                                 Next
 
@@ -251,18 +256,18 @@ Module ModPDF
                                     L_Gfx = XGraphics.FromPdfPage(PageNext)
 
                                     L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 20))
-                                    L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                                    L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
                                     ' Continuation pages show the document-wide page count. The
                                     ' first page of each period is always labelled 1, so in the
                                     ' multi-period report the two numbers can differ.
-                                    L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
+                                    L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
                                     L_PosY += 25
 
                                     L_PosXChange = 0
                                     For k As Integer = 0 To MaxCol
                                         L_PosWith = ColWith(k)
                                         L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                                        L_Gfx.DrawString(TCol(k), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                                        L_Gfx.DrawString(TCol(k), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                                         L_PosXChange += L_PosWith
                                     Next
                                     L_PosY += 20
@@ -384,7 +389,7 @@ Module ModPDF
                         For i As Integer = 0 To ColWithTotal.Count - 1
                             L_PosWith = ColWithTotal(i)
                             L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                            L_Gfx.DrawString(TColTotal(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                            L_Gfx.DrawString(TColTotal(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                             L_PosXChange += L_PosWith
                         Next
                         L_PosY += 20
@@ -400,13 +405,13 @@ Module ModPDF
                             L_PosWith = ColWithTotal(i)
                             Select Case ColTypeTotal(i)
                                 Case 0
-                                    L_Gfx.DrawString(LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                    L_Gfx.DrawString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                 Case 1
-                                    L_Gfx.DrawString(" " & LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                    L_Gfx.DrawString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                 Case 2
-                                    L_Gfx.DrawString(GropString(LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWithTotal(i), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                    L_Gfx.DrawString(GropString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                 Case 3
-                                    L_Gfx.DrawString(GropString(" " & LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWithTotal(i), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                    L_Gfx.DrawString(GropString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                             End Select
                         Next
                         L_PosY += 15
@@ -446,12 +451,12 @@ Module ModPDF
                             L_PosXChange = 0
                             L_PosWith = TColWith
                             L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                            L_Gfx.DrawString(TxtWorkTotal, New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                            L_Gfx.DrawString(TxtWorkTotal, New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
 
                             L_PosY += 20
                             L_PosYStart = L_PosY
 
-                            L_Gfx.DrawString(NewTimeTotal, New Font(FontName, L_PosFontSize, FontStyle.Bold, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                            L_Gfx.DrawString(NewTimeTotal, New XFont(FontName, L_PosFontSize, XFontStyleEx.Bold), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                             L_PosY += 15
 
                             L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX, L_PosYStart, TotalColWith, L_PosY - L_PosYStart))
@@ -460,7 +465,7 @@ Module ModPDF
                         End If
 
                         L_PosY += 20
-                        L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New Font(FontName, 6, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                        L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New XFont(FontName, 6, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
                         If j <> NumberOfWeek.Count - 1 Then
                             L_PosY = 15
                             L_Page = L_Doc.AddPage()
@@ -610,22 +615,22 @@ Module ModPDF
                     TotalColWith += ColWith(i)
                 Next
 
-                L_Gfx.DrawString(Params.Company, New Font(FontName, 18, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Params.Company, New XFont(FontName, 18, XFontStyleEx.Bold), XBrushes.Black, L_PosX, L_PosY)
                 L_PosX = 400
-                L_Gfx.DrawString(Lang.DateName & " : " & Now.ToLongDateString, New Font(FontName, 10, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Lang.DateName & " : " & Now.ToLongDateString, New XFont(FontName, 10, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
                 L_PosX = 15
                 L_PosY += 15
                 L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 40))
-                L_Gfx.DrawString(PersonnelFullName, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
-                L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY + 20, TotalColWith, 20), XStringFormats.Center)
-                L_Gfx.DrawString(Lang.Page & " 1", New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 40), XStringFormats.Center)
+                L_Gfx.DrawString(PersonnelFullName, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Regular), XBrushes.Black, New XRect(L_PosX, L_PosY + 20, TotalColWith, 20), XStringFormats.Center)
+                L_Gfx.DrawString(Lang.Page & " 1", New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 40), XStringFormats.Center)
                 L_PosY += 45
 
                 L_PosXChange = 0
                 For i As Integer = 0 To MaxCol
                     L_PosWith = ColWith(i)
                     L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                    L_Gfx.DrawString(TCol(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                    L_Gfx.DrawString(TCol(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                     L_PosXChange += L_PosWith
                 Next
                 L_PosY += 20
@@ -709,13 +714,13 @@ Module ModPDF
                                         L_PosWith = ColWith(j)
                                         Select Case ColType(j)
                                             Case 0
-                                                L_Gfx.DrawString(Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                                L_Gfx.DrawString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                             Case 1
-                                                L_Gfx.DrawString(" " & Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                                L_Gfx.DrawString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                             Case 2
-                                                L_Gfx.DrawString(GropString(Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(j), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                                L_Gfx.DrawString(GropString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                             Case 3
-                                                L_Gfx.DrawString(GropString(" " & Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(j), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                                L_Gfx.DrawString(GropString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                         End Select
                                     Next
                                     L_PosY += 15
@@ -738,15 +743,15 @@ Module ModPDF
                                         L_Gfx = XGraphics.FromPdfPage(PageNext)
 
                                         L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 20))
-                                        L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
-                                        L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
+                                        L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                                        L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
                                         L_PosY += 25
 
                                         L_PosXChange = 0
                                         For i As Integer = 0 To MaxCol
                                             L_PosWith = ColWith(i)
                                             L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                                            L_Gfx.DrawString(TCol(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                                            L_Gfx.DrawString(TCol(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                                             L_PosXChange += L_PosWith
                                         Next
                                         L_PosY += 20
@@ -855,7 +860,7 @@ Module ModPDF
                 For i As Integer = 0 To ColWithTotal.Count - 1
                     L_PosWith = ColWithTotal(i)
                     L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                    L_Gfx.DrawString(TColTotal(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                    L_Gfx.DrawString(TColTotal(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                     L_PosXChange += L_PosWith
                 Next
                 L_PosY += 20
@@ -871,13 +876,13 @@ Module ModPDF
                     L_PosWith = ColWithTotal(i)
                     Select Case ColTypeTotal(i)
                         Case 0
-                            L_Gfx.DrawString(LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                            L_Gfx.DrawString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                         Case 1
-                            L_Gfx.DrawString(" " & LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                            L_Gfx.DrawString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                         Case 2
-                            L_Gfx.DrawString(GropString(LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWithTotal(i), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                            L_Gfx.DrawString(GropString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                         Case 3
-                            L_Gfx.DrawString(GropString(" " & LigneTotal(i), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWithTotal(i), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                            L_Gfx.DrawString(GropString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                     End Select
                 Next
                 L_PosY += 15
@@ -912,12 +917,12 @@ Module ModPDF
                     L_PosXChange = 0
                     L_PosWith = TColWith
                     L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                    L_Gfx.DrawString(TxtWorkTotal, New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                    L_Gfx.DrawString(TxtWorkTotal, New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
 
                     L_PosY += 20
                     L_PosYStart = L_PosY
 
-                    L_Gfx.DrawString(NewTimeTotal, New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                    L_Gfx.DrawString(NewTimeTotal, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                     L_PosY += 15
 
                     L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX, L_PosYStart, TotalColWith, L_PosY - L_PosYStart))
@@ -926,7 +931,7 @@ Module ModPDF
                 End If
 
                 L_PosY += 20
-                L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New Font(FontName, 6, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New XFont(FontName, 6, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
 
                 ' Here the dates come first, followed by "_" and the person's full name from the
                 ' database.
@@ -952,7 +957,7 @@ Module ModPDF
 
     ''' <summary>
     ''' Writes the same records as StatistiqueUserPDF, as semicolon-separated text without totals.
-    ''' The file goes to AppPath and only its name is returned.
+    ''' The file goes to Params.Repertoire_PDF and only its name is returned.
     ''' </summary>
     Public Function StatistiqueUserCSV(Date_Debut As Date, Date_Fin As Date, IDUser As Integer) As String
         Try
@@ -963,7 +968,8 @@ Module ModPDF
 
             ' With append set to False, an existing file of the same name is replaced.
             ' Encoding.UTF8 makes StreamWriter write a byte-order mark at the start.
-            Using sw As New StreamWriter(Path.Combine(AppPath, NameF), False, System.Text.Encoding.UTF8)
+            TestDirectoryPDF(Params.Repertoire_PDF, True)
+            Using sw As New StreamWriter(Path.Combine(Params.Repertoire_PDF, NameF), False, System.Text.Encoding.UTF8)
                 sw.WriteLine(Lang.Etablissement & " : " & Params.Company)
                 sw.WriteLine("")
                 sw.WriteLine(Lang.TitleDetail & " : " & PersonnelFullName)
@@ -1014,7 +1020,7 @@ Module ModPDF
                                         Ligne(4) = "000:00"
                                     End If
                                     If L_reader("Designation") IsNot DBNull.Value Then
-                                        Ligne(5) = L_reader("Designation").ToString()
+                                        Ligne(5) = L_reader("Designation").ToString().Replace(";", ",")
                                     Else
                                         Ligne(5) = ""
                                     End If
@@ -1122,21 +1128,21 @@ Module ModPDF
                     TotalColWith += ColWith(i)
                 Next
 
-                L_Gfx.DrawString(Params.Company, New Font(FontName, 18, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Params.Company, New XFont(FontName, 18, XFontStyleEx.Bold), XBrushes.Black, L_PosX, L_PosY)
                 L_PosX = 400
-                L_Gfx.DrawString(Lang.DateName & " : " & Now.ToLongDateString, New Font(FontName, 10, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Lang.DateName & " : " & Now.ToLongDateString, New XFont(FontName, 10, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
                 L_PosX = 15
                 L_PosY += 15
                 L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 20))
-                L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
-                L_Gfx.DrawString(Lang.Page & " 1", New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
+                L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                L_Gfx.DrawString(Lang.Page & " 1", New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
                 L_PosY += 25
 
                 L_PosXChange = 0
                 For i As Integer = 0 To MaxCol
                     L_PosWith = ColWith(i)
                     L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                    L_Gfx.DrawString(TCol(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                    L_Gfx.DrawString(TCol(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                     L_PosXChange += L_PosWith
                 Next
                 L_PosY += 20
@@ -1270,13 +1276,13 @@ Module ModPDF
                                         L_PosWith = ColWith(j)
                                         Select Case ColType(j)
                                             Case 0
-                                                L_Gfx.DrawString(Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                                L_Gfx.DrawString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                             Case 1
-                                                L_Gfx.DrawString(" " & Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                                L_Gfx.DrawString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                             Case 2
-                                                L_Gfx.DrawString(GropString(Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(j), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                                L_Gfx.DrawString(GropString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                             Case 3
-                                                L_Gfx.DrawString(GropString(" " & Ligne(j), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(j), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                                L_Gfx.DrawString(GropString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                         End Select
                                     Next
                                     L_PosY += 15
@@ -1299,15 +1305,15 @@ Module ModPDF
                                         L_Gfx = XGraphics.FromPdfPage(PageNext)
 
                                         L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 20))
-                                        L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
-                                        L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
+                                        L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                                        L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
                                         L_PosY += 25
 
                                         L_PosXChange = 0
                                         For i As Integer = 0 To MaxCol
                                             L_PosWith = ColWith(i)
                                             L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                                            L_Gfx.DrawString(TCol(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                                            L_Gfx.DrawString(TCol(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                                             L_PosXChange += L_PosWith
                                         Next
                                         L_PosY += 20
@@ -1378,12 +1384,12 @@ Module ModPDF
                 For i As Integer = 0 To MaxCol
                     L_PosWith = ColWith(i)
                     L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                    L_Gfx.DrawString(InfoDetail(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                    L_Gfx.DrawString(InfoDetail(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                     L_PosXChange += L_PosWith
                 Next
 
                 L_PosY += 30
-                L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New Font(FontName, 6, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New XFont(FontName, 6, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
 
                 ' The name is GPOINT followed by both dates as yyyyMMdd, with no separator.
                 Dim NameF As String = "GPOINT" & Date_Debut.Year.ToString & StrDup(2 - Len(Date_Debut.Month.ToString), "0") & Date_Debut.Month.ToString & StrDup(2 - Len(Date_Debut.Day.ToString), "0") & Date_Debut.Day.ToString & Date_Fin.Year.ToString & StrDup(2 - Len(Date_Fin.Month.ToString), "0") & Date_Fin.Month.ToString & StrDup(2 - Len(Date_Fin.Day.ToString), "0") & Date_Fin.Day.ToString & ".pdf"
@@ -1415,7 +1421,7 @@ Module ModPDF
             Dim TotalGlobal(0 To 7) As Double
 
             ' The name is POINT followed by both dates with no separator. The file is written to
-            ' Params.Repertoire_PDF, unlike the per-user CSV.
+            ' Params.Repertoire_PDF, like the per-user CSV.
             Dim NameF As String = "POINT" & Date_Debut.Year.ToString & StrDup(2 - Len(Date_Debut.Month.ToString), "0") & Date_Debut.Month.ToString & StrDup(2 - Len(Date_Debut.Day.ToString), "0") & Date_Debut.Day.ToString & Date_Fin.Year.ToString & StrDup(2 - Len(Date_Fin.Month.ToString), "0") & Date_Fin.Month.ToString & StrDup(2 - Len(Date_Fin.Day.ToString), "0") & Date_Fin.Day.ToString & ".csv"
             Using sw As New StreamWriter(Path.Combine(Params.Repertoire_PDF, NameF), False, System.Text.Encoding.UTF8)
                 sw.WriteLine(Lang.Etablissement & " : " & Params.Company)
@@ -1683,19 +1689,19 @@ Module ModPDF
                     TotalColWith += ColWith(i)
                 Next
 
-                L_Gfx.DrawString(Params.Company, New Font(FontName, 18, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Params.Company, New XFont(FontName, 18, XFontStyleEx.Bold), XBrushes.Black, L_PosX, L_PosY)
                 L_PosX = 15
                 L_PosY += 15
                 L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 20))
-                L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
-                L_Gfx.DrawString(Lang.Page & " 1", New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
+                L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                L_Gfx.DrawString(Lang.Page & " 1", New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
                 L_PosY += 25
 
                 L_PosXChange = 0
                 For i As Integer = 0 To MaxCol
                     L_PosWith = ColWith(i)
                     L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                    L_Gfx.DrawString(TCol(i), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                    L_Gfx.DrawString(TCol(i), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                     L_PosXChange += L_PosWith
                 Next
                 L_PosY += 20
@@ -1724,13 +1730,13 @@ Module ModPDF
                         L_PosWith = ColWith(j)
                         Select Case ColType(j)
                             Case 0
-                                L_Gfx.DrawString(listV.Items(i).SubItems(j).Text, New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                L_Gfx.DrawString(listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                             Case 1
-                                L_Gfx.DrawString(" " & listV.Items(i).SubItems(j).Text, New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                L_Gfx.DrawString(" " & listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                             Case 2
-                                L_Gfx.DrawString(GropString(listV.Items(i).SubItems(j).Text, New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(j), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                L_Gfx.DrawString(GropString(listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                             Case 3
-                                L_Gfx.DrawString(GropString(" " & listV.Items(i).SubItems(j).Text, New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), ColWith(j), L_Gfx), New Font(FontName, L_PosFontSize, FontStyle.Regular, GraphicsUnit.World), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                L_Gfx.DrawString(GropString(" " & listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                         End Select
                     Next
                     L_PosY += 15
@@ -1753,15 +1759,15 @@ Module ModPDF
                         L_Gfx = XGraphics.FromPdfPage(PageNext)
 
                         L_Gfx.DrawRectangle(XBrushes.WhiteSmoke, New XRect(L_PosX, L_PosY, TotalColWith, 20))
-                        L_Gfx.DrawString(TitreDetail, New Font(FontName, 14, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
-                        L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New Font(FontName, 8, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
+                        L_Gfx.DrawString(TitreDetail, New XFont(FontName, 14, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX, L_PosY, TotalColWith, 20), XStringFormats.Center)
+                        L_Gfx.DrawString(Lang.Page & " " & L_Doc.PageCount, New XFont(FontName, 8, XFontStyleEx.Regular), XBrushes.Black, New XRect(TotalColWith - 30, L_PosY, 60, 20), XStringFormats.Center)
                         L_PosY += 25
 
                         L_PosXChange = 0
                         For j As Integer = 0 To MaxCol
                             L_PosWith = ColWith(j)
                             L_Gfx.DrawRectangle(XPens.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20))
-                            L_Gfx.DrawString(TCol(j), New Font(FontName, 10, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
+                            L_Gfx.DrawString(TCol(j), New XFont(FontName, 10, XFontStyleEx.Bold), XBrushes.Black, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 20), XStringFormats.Center)
                             L_PosXChange += L_PosWith
                         Next
                         L_PosY += 20
@@ -1780,9 +1786,10 @@ Module ModPDF
                 Next
 
                 L_PosY += 15
-                L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New Font(FontName, 6, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, L_PosX, L_PosY)
+                L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New XFont(FontName, 6, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
 
                 ' The name uses today's date, so a second run on the same day gives the same name.
+                TestDirectoryPDF(Params.Repertoire_PDF, True)
                 Dim NameF As String = Path.Combine(Params.Repertoire_PDF, "ListStaff_" & Now.Year.ToString & StrDup(2 - Len(Now.Month.ToString), "0") & Now.Month.ToString & StrDup(2 - Len(Now.Day.ToString), "0") & Now.Day.ToString & ".pdf")
 
                 L_Doc.Options.UseFlateDecoderForJpegImages = PdfUseFlateDecoderForJpegImages.Automatic
@@ -1922,8 +1929,8 @@ Module ModPDF
                     ' its right in boxes 210 wide (x + 70 to x + 280), 30 high each.
                     L_Gfx.DrawImage(imgBody, X, Y, 70, 70)
 
-                    L_Gfx.DrawString(GropString(Utilisateurs(i), New Font(FontName, L_FontSize, FontStyle.Bold, GraphicsUnit.World), 280, L_Gfx), New Font(FontName, L_FontSize, FontStyle.Bold, GraphicsUnit.World), XBrushes.Black, New XRect(X + 70, Y, 210, 30), XStringFormats.Center)
-                    L_Gfx.DrawString(GropString(Utilisateurs(i + 3), New Font(FontName, L_FontSize - 4, FontStyle.Regular, GraphicsUnit.World), 280, L_Gfx), New Font(FontName, L_FontSize - 4, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(X + 70, Y + 30, 210, 30), XStringFormats.Center)
+                    L_Gfx.DrawString(GropString(Utilisateurs(i), New XFont(FontName, L_FontSize, XFontStyleEx.Bold), 280, L_Gfx), New XFont(FontName, L_FontSize, XFontStyleEx.Bold), XBrushes.Black, New XRect(X + 70, Y, 210, 30), XStringFormats.Center)
+                    L_Gfx.DrawString(GropString(Utilisateurs(i + 3), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), 280, L_Gfx), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), XBrushes.Black, New XRect(X + 70, Y + 30, 210, 30), XStringFormats.Center)
 
 
                     ' With barcodes on, the lower part of the card holds the barcode, 260 by 70
@@ -1940,11 +1947,11 @@ Module ModPDF
                             L_Gfx.DrawImage(imgQrCode, X + 10, Y + 70 + 2, 260, 70)
                         End If
                     Else
-                        L_Gfx.DrawString(GropString(Params.Company, New Font(FontName, L_FontSize, FontStyle.Regular, GraphicsUnit.World), 280, L_Gfx), New Font(FontName, L_FontSize - 4, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, New XRect(X, Y + 70 + 30, 280, 30), XStringFormats.Center)
+                        L_Gfx.DrawString(GropString(Params.Company, New XFont(FontName, L_FontSize, XFontStyleEx.Regular), 280, L_Gfx), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), XBrushes.Black, New XRect(X, Y + 70 + 30, 280, 30), XStringFormats.Center)
                     End If
 
                     ' The credit line sits 2 units above the card's bottom edge in size 4.
-                    L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New Font(FontName, 4, FontStyle.Regular, GraphicsUnit.World), XBrushes.Black, X + 2, Y + 150 - 2)
+                    L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New XFont(FontName, 4, XFontStyleEx.Regular), XBrushes.Black, X + 2, Y + 150 - 2)
 
                     ' The row advances only after a right-hand card, when ChgColum has flipped
                     ' back to True.
@@ -1959,6 +1966,7 @@ Module ModPDF
                     End If
                 Next
 
+                TestDirectoryPDF(Params.Repertoire_PDF, True)
                 Dim NameF As String = Path.Combine(Params.Repertoire_PDF, "CardStaff_" & Now.Year.ToString & StrDup(2 - Len(Now.Month.ToString), "0") & Now.Month.ToString & StrDup(2 - Len(Now.Day.ToString), "0") & Now.Day.ToString & ".pdf")
 
                 L_Doc.Options.UseFlateDecoderForJpegImages = PdfUseFlateDecoderForJpegImages.Automatic

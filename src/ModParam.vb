@@ -182,9 +182,9 @@ Public Module ModParam
 
 
         ''' <summary>
-        ''' This has no initializer, so it stays Nothing unless the loaded file supplies a list.
+        ''' Starts empty; the loaded file adds its entries.
         ''' </summary>
-        Public Property ListDelWeb As List(Of Integer)
+        Public Property ListDelWeb As List(Of Integer) = New List(Of Integer)
 
         ''' <summary>Recuprer le FTP automatiquement</summary>
         Public Property RecupStore As Boolean = False

@@ -1,4 +1,5 @@
 Namespace BelbeFen
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class ParamOther
     Inherits System.Windows.Forms.UserControl
 
@@ -1370,5 +1371,101 @@ Partial Class ParamOther
         Me.ResumeLayout(False)
 
     End Sub
+
+    'UserControl remplace la méthode Dispose pour nettoyer la liste des composants.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requise par le Concepteur Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents FlowLayoutPanel_Divers As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents TableLayoutPanel15 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel_Text02 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TextBox_Password As System.Windows.Forms.TextBox
+    Friend WithEvents Label_Password As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_Meteo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_Meteo As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Meteo As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_MeteoView As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_MeteoView As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_MeteoView As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_MetoLocalisation As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_MeteoLocalisation As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_MeteoLocalisation As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_MeteoTown As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_MeteoTown As System.Windows.Forms.Label
+    Friend WithEvents Button_TestMeteo As System.Windows.Forms.Button
+    Friend WithEvents Meteo1 As MeteoControl.Meteo
+    Friend WithEvents TableLayoutPanel22 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_Baterry As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Baterry As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel10 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_H24 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_H24 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel24 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_Qwerty As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Qwerty As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_KeyboardAuto As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_KeyboardAuto As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_KeyboardAuto As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_Reduce As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_Reduce As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Reduce As System.Windows.Forms.PictureBox
+    Friend WithEvents TableLayoutPanel_PasswordEnd As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_PasswordEnd As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_PasswordEnd As System.Windows.Forms.PictureBox
+    Friend WithEvents TableLayoutPanel_PasswordInfo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_PasswordInfo As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_PasswordInfo As System.Windows.Forms.PictureBox
+    Friend WithEvents TableLayoutPanel17 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel_Text01 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TextBox_Rep_PDF As System.Windows.Forms.TextBox
+    Friend WithEvents Label_Sauve_Rep As System.Windows.Forms.Label
+    Friend WithEvents Button_Find_Rep As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_Restor As System.Windows.Forms.PictureBox
+    Friend WithEvents TableLayoutPanel18 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel_Text03 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ComboBox_Langage As System.Windows.Forms.ComboBox
+    Friend WithEvents Label_Langage As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel23 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel_Text04 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ComboBox_Theme As System.Windows.Forms.ComboBox
+    Friend WithEvents Label_Theme As System.Windows.Forms.Label
+    Friend WithEvents Button_Correction As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel13 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Button_Log As System.Windows.Forms.Button
+    Friend WithEvents Button_Update As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel19 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_Taille_Menu As System.Windows.Forms.Label
+    Friend WithEvents Button_Moins As System.Windows.Forms.Button
+    Friend WithEvents Button_Plus As System.Windows.Forms.Button
+    Friend WithEvents Button_Save As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel_Backup As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PictureBox_Backup As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Backup As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_DelaisBackup As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_DelaisBackupDays As System.Windows.Forms.Label
+    Friend WithEvents Label_DelaisBackup As System.Windows.Forms.Label
+    Friend WithEvents ComboBox_DelaisBackup As System.Windows.Forms.ComboBox
+    Friend WithEvents Button_BackupNow As System.Windows.Forms.Button
+    Friend WithEvents Button_ReinitBackup As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel_Autorun As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_Autorun As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_AutoRun As System.Windows.Forms.PictureBox
+    Friend WithEvents Button_RestorDemo As System.Windows.Forms.Button
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents TableLayoutPanel_Main As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_Titre As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel_Text05 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TextBox_MeteoTown As System.Windows.Forms.TextBox
 End Class
 End Namespace

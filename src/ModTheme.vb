@@ -1,0 +1,64 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Xml
+Imports System.Xml.Serialization
+
+Namespace BelbeFen
+''' <summary>
+''' The colour themes of Theme.xml. The start-up applies the theme named Params.Theme to the
+''' ModVariable colours and pictures.
+''' </summary>
+Public Module ModTheme
+
+    Public Themes As New List(Of DefTheme)
+
+    ''' <summary>One theme: ARGB colours (Color.ToArgb) and PNG pictures (Nothing = no picture).</summary>
+    Public Class DefTheme
+        Public Property Name As String = String.Empty
+        Public Property ColorMenuBack As Integer
+        Public Property ColorMenuText As Integer
+        Public Property ColorMenuSelect As Integer
+        Public Property ColorMenuSelectText As Integer
+        Public Property ColorEnteteBack As Integer
+        Public Property ColorEnteteSep As Integer
+        Public Property ColorEnteteText As Integer
+        Public Property ColorMainBack As Integer
+        Public Property ColorButtonBack As Integer
+        ''' <summary>Staff tile, not at work.</summary>
+        Public Property ColorButton As Integer
+        ''' <summary>Staff tile, at work.</summary>
+        Public Property ColorButton1 As Integer
+        ''' <summary>Staff tile, on a break.</summary>
+        Public Property ColorButton2 As Integer
+        ''' <summary>Staff tile, error.</summary>
+        Public Property ColorButton3 As Integer
+        Public Property ColorParm As Integer
+        Public Property ColorParmText As Integer
+        Public Property ColorParmSub As Integer
+        Public Property ColorParmSubText As Integer
+        Public Property ColorSelect As Integer
+        Public Property PictureOn As Byte()
+        Public Property PictureOff As Byte()
+        Public Property PictureCheck As Byte()
+        Public Property PictureUnCheck As Byte()
+        Public Property PictureDay As Byte()
+        Public Property PictureNight As Byte()
+    End Class
+
+    ''' <summary>Reads Rep\Theme.xml into Themes; on failure Themes is left as it was.</summary>
+    Public Sub Load(Rep As String)
+        Try
+            Dim SerializerXML As New XmlSerializer(GetType(List(Of DefTheme)))
+            Using ReadStream As New StreamReader(Path.Combine(Rep, "Theme.xml"))
+                Using ReadXML As New XmlTextReader(ReadStream)
+                    ReadXML.DtdProcessing = DtdProcessing.Prohibit
+                    Themes = DirectCast(SerializerXML.Deserialize(ReadXML), List(Of DefTheme))
+                End Using
+            End Using
+        Catch ex As Exception
+            Log_Write(MethodBase.GetCurrentMethod().Name & " : " & ex.Message)
+        End Try
+    End Sub
+
+End Module
+End Namespace
