@@ -368,7 +368,7 @@ Partial Public Class FrmMain
 
         ' The query returns ID;Email;DateRapport;Name for each row, joined into one flat list, so
         ' fields are read by offset from j.
-        For j = 0 To List.Length - 1 Step 4
+        For j = 0 To List.Length - 4 Step 4
 
             Dim ToSend As Boolean = False
 

@@ -171,8 +171,13 @@ Partial Public Class FrmMain
         Dim Battery As System.Windows.Forms.PowerLineStatus
         Dim BatteryPercent As Single
 
-        Battery = System.Windows.Forms.SystemInformation.PowerStatus.PowerLineStatus
-        BatteryPercent = (System.Windows.Forms.SystemInformation.PowerStatus.BatteryLifePercent * 100)
+        Try
+            Battery = System.Windows.Forms.SystemInformation.PowerStatus.PowerLineStatus
+            BatteryPercent = (System.Windows.Forms.SystemInformation.PowerStatus.BatteryLifePercent * 100)
+        Catch ex As NotImplementedException
+            ' Mono has no power status off Windows: unknown, as the code shows it (no icon).
+            Battery = PowerLineStatus.Unknown
+        End Try
 
         Select Case Battery
             Case PowerLineStatus.Offline
@@ -625,6 +630,8 @@ Partial Public Class FrmMain
         ' Places the weather detail window 330 px in from the right edge of the form.
         Meteo1.DeltaLeft = Width - 330
         Meteo1.EnableMeteo = Params.ActiveMeteo
+        ' The screen saver counts the idle time from here.
+        UseLogiciel = Now
     End Sub
 
     Private Sub Button_Regist_Click(sender As Object, e As EventArgs) Handles Button_Regist.Click

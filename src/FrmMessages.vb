@@ -15,6 +15,13 @@ Public Class FrmMessages
 
     Private Sub AfficheMessage()
         If Index >= ModMessagerie.Messages.Count Then
+            ' Messages holds only the ones shown (FrmMain filtered it): the whole file is read
+            ' again and those are marked read in it, so the others stay in Message.xml.
+            Dim Shown As List(Of ModMessagerie.DefMessage) = ModMessagerie.Messages
+            ModMessagerie.Load(LocalPath)
+            For Each M As ModMessagerie.DefMessage In ModMessagerie.Messages
+                If Shown.Exists(Function(S) S.DateMessage = M.DateMessage AndAlso S.Logiciel = M.Logiciel AndAlso S.IDComputer = M.IDComputer AndAlso S.Langage = M.Langage AndAlso S.Message_Text = M.Message_Text) Then M.View = True
+            Next
             ModMessagerie.Save(LocalPath)
             Close()
             Return

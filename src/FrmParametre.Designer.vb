@@ -23,6 +23,7 @@ Partial Class FrmParametre
         Me.Panel_Top = New System.Windows.Forms.Panel()
         Me.Label_Titre = New System.Windows.Forms.Label()
         Me.Button_Close = New System.Windows.Forms.Button()
+        Me.CheckBox_Service = New System.Windows.Forms.CheckBox()
         Me.ParamOther1 = New BelbeFen.ParamOther()
         Me.Panel_Top.SuspendLayout()
         Me.SuspendLayout()
@@ -30,6 +31,7 @@ Partial Class FrmParametre
         'Panel_Top
         '
         Me.Panel_Top.Controls.Add(Me.Label_Titre)
+        Me.Panel_Top.Controls.Add(Me.CheckBox_Service)
         Me.Panel_Top.Controls.Add(Me.Button_Close)
         Me.Panel_Top.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel_Top.Location = New System.Drawing.Point(0, 0)
@@ -66,6 +68,14 @@ Partial Class FrmParametre
         '
         'ParamOther1
         '
+        'CheckBox_Service
+        '
+        Me.CheckBox_Service.Dock = System.Windows.Forms.DockStyle.Right
+        Me.CheckBox_Service.Font = New System.Drawing.Font("Segoe UI Light", 14.25!)
+        Me.CheckBox_Service.Name = "CheckBox_Service"
+        Me.CheckBox_Service.Size = New System.Drawing.Size(260, 60)
+        Me.CheckBox_Service.Text = "Boutons des services"
+        '
         Me.ParamOther1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ParamOther1.Location = New System.Drawing.Point(0, 60)
         Me.ParamOther1.Name = "ParamOther1"
@@ -93,6 +103,7 @@ Partial Class FrmParametre
     Friend WithEvents Panel_Top As System.Windows.Forms.Panel
     Friend WithEvents Label_Titre As System.Windows.Forms.Label
     Friend WithEvents Button_Close As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_Service As System.Windows.Forms.CheckBox
     Friend WithEvents ParamOther1 As BelbeFen.ParamOther
 End Class
 End Namespace

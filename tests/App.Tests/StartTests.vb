@@ -25,4 +25,87 @@ Public Class StartTests
               End Sub)
     End Sub
 
+    ''' <summary>A new start of the program in the same data folder: settings and texts as a new process has them.</summary>
+    Private Shared Sub Restart()
+        Params = New ModParam.DefPointage()
+        Lang = New DefLang()
+        Licence = 0
+        CloseSoft = False
+    End Sub
+
+    <Fact>
+    Public Sub FirstRun_DemoDeclined_EmptyDatabaseHoldsEveryBoardColumn()
+        RunUi(Sub()
+                  NewDataFolder()
+                  AnswerOk("FrmFirtsRun")
+                  Answer("FrmDialog", Sub(f) f.DialogResult = DialogResult.Cancel)
+                  Dim main As FrmMain = My.MyProject.Forms.FrmMain
+                  main.Show()
+                  Assert.True(Pump(Function() Params.VersionLogiciel > 0 AndAlso Not main.Timer_First.Enabled), "the start never ended")
+                  Assert.True(IO.File.Exists(DataDB))
+                  Assert.Equal(0L, CLng(DbValue("SELECT COUNT(*) FROM Personnels")))
+                  ' The board reads these columns for each tile; MakeDb alone lacks Picture and Fingerprint.
+                  DbValue("SELECT ID, Name, Statuts, Picture, Type, WebPoint, Fingerprint, IDPoint, IDPause FROM Personnels")
+                  Assert.Equal(0, main.Panel_Personnel.Controls.Count)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Reduce_Minimises_End_SavesLocallyWritesParamsAndCloses()
+        RunUi(Sub()
+                  Dim folder As String = NewDataFolder()
+                  AnswerOk("FrmFirtsRun")
+                  AnswerOk("FrmDialog")
+                  Params.AppReduce = True
+                  Dim main As FrmMain = StartMain(4)
+                  Assert.True(main.PictureBox_Reduce.Visible)
+                  Click(main.PictureBox_Reduce)
+                  ' Xvfb has no window manager to iconify the window, so there Form.WindowState reads back
+                  ' Normal: Mono's Form keeps the state asked for in its field window_state.
+                  ' (Reading WindowState first would overwrite that field with Normal.)
+                  Assert.Equal(FormWindowState.Minimized, CType(GetType(Form).GetField("window_state", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main), FormWindowState))
+                  Params.DelaisBackupWeb = 17
+                  Click(main.PictureBox_End)
+                  Assert.True(Pump(Function() main.IsDisposed), "the main window did not close")
+                  Dim saved As String() = Directory.GetFiles(Path.Combine(folder, "SauveLocal")).Select(Function(f) Path.GetFileName(f)).ToArray()
+                  Assert.Contains(saved, Function(f) f.EndsWith("_Params.xml"))
+                  Assert.Contains(saved, Function(f) f.EndsWith("_Base.db3"))
+                  Dim xml As String = IO.File.ReadAllText(Path.Combine(folder, "Params.xml"))
+                  Assert.Contains("<DelaisBackupWeb>17</DelaisBackupWeb>", xml)
+                  Assert.Contains("<FirtsRun>false</FirtsRun>", xml)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaterStart_GoesStraightToBoard_MissingDatabaseIsRestoredFromLocalBackup()
+        RunUi(Sub()
+                  NewDataFolder()
+                  AnswerOk("FrmFirtsRun")
+                  AnswerOk("FrmDialog")
+                  Dim first As FrmMain = StartMain(4)
+                  Click(first.PictureBox_End)
+                  Assert.True(Pump(Function() first.IsDisposed))
+
+                  ' Second start: no wizard, no question.
+                  Restart()
+                  Dim shown As New List(Of String)
+                  For Each name As String In {"FrmFirtsRun", "FrmDialog"}
+                      Answer(name, Sub(f)
+                                       shown.Add(f.Name)
+                                       f.DialogResult = DialogResult.OK
+                                   End Sub)
+                  Next
+                  Dim main As FrmMain = StartMain(4)
+                  Assert.Empty(shown)
+                  main.Close()
+
+                  ' The database has gone: OK to the error, then the newest local backup is restored.
+                  IO.File.Delete(DataDB)
+                  Restart()
+                  AnswerOk("FrmDialog")
+                  Answer("FrmRecupSauvegarde", Sub(f) DirectCast(f, FrmRecupSauvegarde).Button_OK.PerformClick())
+                  StartMain(4)
+              End Sub)
+    End Sub
+
 End Class

@@ -1,4 +1,6 @@
+Imports System.Reflection
 Imports System.Threading
+Imports Microsoft.Win32
 
 ''' <summary>Runs tests as the program runs: on an STA UI thread, with a fresh data folder, answering the modal forms it opens.</summary>
 Public Module TestEnv
@@ -9,10 +11,15 @@ Public Module TestEnv
     ''' <summary>Runs a test body on its own STA thread and rethrows what it threw.</summary>
     Public Sub RunUi(body As Action)
         Dim failure As Exception = Nothing
+        ' Every start checks the licence and writes the registry: each test begins as on a machine that
+        ' never ran the program (the start's own check makes the demo trial), and what was there is put back.
+        Dim savedRegistry As Dictionary(Of String, Dictionary(Of String, Object)) = SaveRegistry()
+        Registry.CurrentUser.DeleteSubKeyTree(RegKey, False)
         Dim ui As New Thread(Sub()
                                  Dim answerer As New System.Windows.Forms.Timer With {.Interval = 50}
                                  AddHandler answerer.Tick, AddressOf AnswerOpenForms
                                  answerer.Start()
+                                 TakeOverMonoPosts()
                                  Try
                                      body()
                                  Catch ex As Exception
@@ -29,7 +36,52 @@ Public Module TestEnv
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         ui.Join()
+        RestoreRegistry(savedRegistry)
         If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's WindowsFormsSynchronizationContext posts every call (BackgroundWorker progress and
+    ''' completion) to one static control made on the process's first UI thread; each test's UI
+    ''' thread takes it over, or its workers' completions go to a thread that has ended.
+    ''' </summary>
+    Private Sub TakeOverMonoPosts()
+        Dim invokeControl As Reflection.FieldInfo = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        If invokeControl Is Nothing Then Return
+        Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(WindowsFormsSynchronizationContext).TypeHandle)
+        Dim target As New Control()
+        target.CreateControl()
+        invokeControl.SetValue(Nothing, target)
+    End Sub
+
+    ''' <summary>The vendor's registry key as ModPostVersion keeps it (HKCU\key\Pointeuse).</summary>
+    Public ReadOnly RegKey As String = CStr(GetType(ModPostVersion).GetField("RegKey", BindingFlags.NonPublic Or BindingFlags.Static).GetRawConstantValue())
+
+    ''' <summary>The vendor key's values and its software subkeys' values, to put back after a test.</summary>
+    Private Function SaveRegistry() As Dictionary(Of String, Dictionary(Of String, Object))
+        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(RegKey)
+            If key Is Nothing Then Return Nothing
+            Dim saved As New Dictionary(Of String, Dictionary(Of String, Object))
+            saved("") = key.GetValueNames().ToDictionary(Function(n) n, Function(n) key.GetValue(n))
+            For Each name As String In key.GetSubKeyNames()
+                Using subKey As RegistryKey = key.OpenSubKey(name)
+                    saved(name) = subKey.GetValueNames().ToDictionary(Function(n) n, Function(n) subKey.GetValue(n))
+                End Using
+            Next
+            Return saved
+        End Using
+    End Function
+
+    Private Sub RestoreRegistry(saved As Dictionary(Of String, Dictionary(Of String, Object)))
+        Registry.CurrentUser.DeleteSubKeyTree(RegKey, False)
+        If saved Is Nothing Then Return
+        For Each entry In saved
+            Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(If(entry.Key = "", RegKey, RegKey & "\" & entry.Key))
+                For Each value In entry.Value
+                    key.SetValue(value.Key, value.Value)
+                Next
+            End Using
+        Next
     End Sub
 
     ''' <summary>A new empty data folder, as on a first start; settings and texts back to their defaults.</summary>
@@ -78,6 +130,11 @@ Public Module TestEnv
         Loop
         Return True
     End Function
+
+    ''' <summary>Clicks a control as the user does (raises its Click event).</summary>
+    Public Sub Click(ctl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
 
     ''' <summary>One value from the program's database.</summary>
     Public Function DbValue(sql As String, ParamArray values() As Object) As Object
