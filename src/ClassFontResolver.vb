@@ -1,6 +1,3 @@
-Imports System.IO
-Imports PdfSharp.Fonts
-
 Namespace BelbeFen
 ''' <summary>
 ''' Font resolver for PDFsharp's Core build (Linux/Mono and Windows). A family name plus bold/italic

@@ -1,5 +1,3 @@
-Imports System.Drawing.Drawing2D
-
 Namespace BelbeFen
 ''' <summary>Rounded shapes for controls (Control.Region).</summary>
 Public Class ClassShape

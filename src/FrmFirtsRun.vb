@@ -1,5 +1,3 @@
-Imports System.IO
-
 Namespace BelbeFen
 ''' <summary>
 ''' Premier démarrage : choix de la langue parmi les fichiers AppPath\Langage\*.xml.

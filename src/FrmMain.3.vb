@@ -464,63 +464,9 @@ Partial Public Class FrmMain
         ' Chargement des themes après la copie du fichier; the first theme named Params.Theme is
         ' applied (none matching leaves the colours as they are).
         ModTheme.Load(AppPath)
-        For i As Integer = 0 To ModTheme.Themes.Count - 1
-            If Params.Theme = ModTheme.Themes(i).Name Then
-                ColorMenu = Color.FromArgb(ModTheme.Themes(i).ColorMenuBack)
-                ColorMenuText = Color.FromArgb(ModTheme.Themes(i).ColorMenuText)
-                ColorMenuSelect = Color.FromArgb(ModTheme.Themes(i).ColorMenuSelect)
-                ColorMenuSelectText = Color.FromArgb(ModTheme.Themes(i).ColorMenuSelectText)
-                ColorEnteteBack = Color.FromArgb(ModTheme.Themes(i).ColorEnteteBack)
-                ColorEnteteSep = Color.FromArgb(ModTheme.Themes(i).ColorEnteteSep)
-                ColorEnteteText = Color.FromArgb(ModTheme.Themes(i).ColorEnteteText)
-                ColorMainBack = Color.FromArgb(ModTheme.Themes(i).ColorMainBack)
-                ColorButtonBack = Color.FromArgb(ModTheme.Themes(i).ColorButtonBack)
-                ColorPointageNoWork = Color.FromArgb(ModTheme.Themes(i).ColorButton)
-                ColorPointageWork = Color.FromArgb(ModTheme.Themes(i).ColorButton1)
-                ColorPointagePause = Color.FromArgb(ModTheme.Themes(i).ColorButton2)
-                ColorPointageErreur = Color.FromArgb(ModTheme.Themes(i).ColorButton3)
-                ColorParamBack = Color.FromArgb(ModTheme.Themes(i).ColorParm)
-                ColorParamBackText = Color.FromArgb(ModTheme.Themes(i).ColorParmText)
-                ColorParamBackSub = Color.FromArgb(ModTheme.Themes(i).ColorParmSub)
-                ColorParamBackTextSub = Color.FromArgb(ModTheme.Themes(i).ColorParmSubText)
-                ColorButSelect = Color.FromArgb(ModTheme.Themes(i).ColorSelect)
-                ' A picture absent from the theme clears the old one.
-                If ModTheme.Themes(i).PictureOn IsNot Nothing Then
-                    PictureOn = ByteArrayToImage(ModTheme.Themes(i).PictureOn)
-                Else
-                    PictureOn = Nothing
-                End If
-                If ModTheme.Themes(i).PictureOff IsNot Nothing Then
-                    PictureOff = ByteArrayToImage(ModTheme.Themes(i).PictureOff)
-                Else
-                    PictureOff = Nothing
-                End If
-                If ModTheme.Themes(i).PictureCheck IsNot Nothing Then
-                    PictureCheck = ByteArrayToImage(ModTheme.Themes(i).PictureCheck)
-                Else
-                    PictureCheck = Nothing
-                End If
-                If ModTheme.Themes(i).PictureUnCheck IsNot Nothing Then
-                    PictureUnCheck = ByteArrayToImage(ModTheme.Themes(i).PictureUnCheck)
-                Else
-                    PictureUnCheck = Nothing
-                End If
-                If ModTheme.Themes(i).PictureDay IsNot Nothing Then
-                    PictureDay = ByteArrayToImage(ModTheme.Themes(i).PictureDay)
-                Else
-                    PictureDay = Nothing
-                End If
-                If ModTheme.Themes(i).PictureNight IsNot Nothing Then
-                    PictureNight = ByteArrayToImage(ModTheme.Themes(i).PictureNight)
-                Else
-                    PictureNight = Nothing
-                End If
-
-                ' Applies the new colours to the header and main panels.
-                Main_HandleCreated(sender, e)
-                Exit For
-            End If
-        Next
+        ModTheme.Apply(Params.Theme)
+        ' Applies the new colours to the header and main panels.
+        Main_HandleCreated(sender, e)
 
         ' Chargement du langage
         ModLang.Load(Params.Langage)

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Namespace BelbeFen
 ''' <summary>
 ''' Choix d'une sauvegarde locale (AppPath\SauveLocal) du fichier NameFile, la plus récente en tête.

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Net
-Imports FluentFTP
-
 Namespace BelbeFen
 ''' <summary>
 ''' Sauvegarde web à la fermeture : à l'affichage, envoie sur le FTP de sauvegarde les fichiers

@@ -1,5 +1,3 @@
-Imports System.Collections.ObjectModel
-
 Namespace BelbeFen
 ''' <summary>
 ''' Envoi d'un e-mail avec pièces jointes par le service de messagerie (ModPostVersion.SendEmail).

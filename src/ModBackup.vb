@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Xml
-Imports System.Xml.Serialization
-
 Namespace BelbeFen
 ''' <summary>Index of the files sent to the web backup, BackupFtp.xml (Visual Basic form of ModBackup.cs).</summary>
 Public Module ModBackup

@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Xml
-Imports System.Xml.Serialization
-
 Namespace BelbeFen
 ''' <summary>Versions on offer, read from CheckVersion.xml (Visual Basic form of ModCheckVersion.cs).</summary>
 Public Module ModCheckVersion

@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Net.NetworkInformation
-Imports System.Security.Cryptography
-Imports System.Text
-
 Namespace BelbeFen
 ''' <summary>
 ''' Identifiers of this machine, hashed by ModPostVersion.GetID. The hardware numbers were read

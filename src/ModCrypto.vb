@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports System.Security.Cryptography
-Imports System.Text
-
 Namespace BelbeFen
 ''' <summary>
 ''' Visual Basic form of ModCrypto.cs: TripleDES (ECB) with an MD5 of the key, Base64 text.

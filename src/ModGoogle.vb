@@ -1,12 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Threading
-Imports Google.Apis.Auth.OAuth2
-Imports Google.Apis.Calendar.v3
-Imports Google.Apis.Calendar.v3.Data
-Imports Google.Apis.Services
-Imports Google.Apis.Util.Store
-
 Namespace BelbeFen
 ''' <summary>Clock periods as events of the user's Google calendar (Visual Basic form of ModGoogle.cs).</summary>
 Public Module ModGoogle

@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Xml
-Imports System.Xml.Serialization
-
 Namespace BelbeFen
 ''' <summary>
 ''' The texts of the program. Lang holds the current language; its built-in values are French,

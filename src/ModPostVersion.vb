@@ -1,10 +1,3 @@
-Imports System.Collections.ObjectModel
-Imports System.Collections.Specialized
-Imports System.IO
-Imports System.Net
-Imports FluentFTP
-Imports Microsoft.Win32
-
 Namespace BelbeFen
 ''' <summary>
 ''' Client of the vendor's licence server, web portal, mail relay and FTP (Visual Basic form of

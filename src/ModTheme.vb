@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Xml
-Imports System.Xml.Serialization
-
 Namespace BelbeFen
 ''' <summary>
 ''' The colour themes of Theme.xml. The start-up applies the theme named Params.Theme to the
@@ -58,6 +53,39 @@ Public Module ModTheme
         Catch ex As Exception
             Log_Write(MethodBase.GetCurrentMethod().Name & " : " & ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>Sets ModVariable's theme colours and pictures from the theme of that name (none matching leaves them as they are).</summary>
+    Public Sub Apply(Name As String)
+        For i As Integer = 0 To Themes.Count - 1
+            If Name = Themes(i).Name Then
+                ColorMenu = Color.FromArgb(Themes(i).ColorMenuBack)
+                ColorMenuText = Color.FromArgb(Themes(i).ColorMenuText)
+                ColorMenuSelect = Color.FromArgb(Themes(i).ColorMenuSelect)
+                ColorMenuSelectText = Color.FromArgb(Themes(i).ColorMenuSelectText)
+                ColorEnteteBack = Color.FromArgb(Themes(i).ColorEnteteBack)
+                ColorEnteteSep = Color.FromArgb(Themes(i).ColorEnteteSep)
+                ColorEnteteText = Color.FromArgb(Themes(i).ColorEnteteText)
+                ColorMainBack = Color.FromArgb(Themes(i).ColorMainBack)
+                ColorButtonBack = Color.FromArgb(Themes(i).ColorButtonBack)
+                ColorPointageNoWork = Color.FromArgb(Themes(i).ColorButton)
+                ColorPointageWork = Color.FromArgb(Themes(i).ColorButton1)
+                ColorPointagePause = Color.FromArgb(Themes(i).ColorButton2)
+                ColorPointageErreur = Color.FromArgb(Themes(i).ColorButton3)
+                ColorParamBack = Color.FromArgb(Themes(i).ColorParm)
+                ColorParamBackText = Color.FromArgb(Themes(i).ColorParmText)
+                ColorParamBackSub = Color.FromArgb(Themes(i).ColorParmSub)
+                ColorParamBackTextSub = Color.FromArgb(Themes(i).ColorParmSubText)
+                ColorButSelect = Color.FromArgb(Themes(i).ColorSelect)
+                PictureOn = If(Themes(i).PictureOn Is Nothing, Nothing, ByteArrayToImage(Themes(i).PictureOn))
+                PictureOff = If(Themes(i).PictureOff Is Nothing, Nothing, ByteArrayToImage(Themes(i).PictureOff))
+                PictureCheck = If(Themes(i).PictureCheck Is Nothing, Nothing, ByteArrayToImage(Themes(i).PictureCheck))
+                PictureUnCheck = If(Themes(i).PictureUnCheck Is Nothing, Nothing, ByteArrayToImage(Themes(i).PictureUnCheck))
+                PictureDay = If(Themes(i).PictureDay Is Nothing, Nothing, ByteArrayToImage(Themes(i).PictureDay))
+                PictureNight = If(Themes(i).PictureNight Is Nothing, Nothing, ByteArrayToImage(Themes(i).PictureNight))
+                Exit For
+            End If
+        Next
     End Sub
 
 End Module

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Net
-Imports FluentFTP
-
 Namespace BelbeFen
 ''' <summary>
 ''' Update check: fetches the list of the versions on offer (CheckVersion.xml) from the vendor FTP

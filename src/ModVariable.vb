@@ -1,7 +1,3 @@
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Imaging
-Imports System.IO
-
 Namespace BelbeFen
 ''' <summary>
 ''' Shared state of the program (folders, licence, theme) and the small helpers the other

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Namespace BelbeFen
 ''' <summary>
 ''' "Other settings" panel shown by FrmParametre. Each control edits one setting of Params; the
@@ -166,43 +164,10 @@ Partial Public Class ParamOther
         End If
         If ComboBox_Theme.SelectedItem IsNot Nothing AndAlso ComboBox_Theme.SelectedItem.ToString <> Params.Theme Then
             Params.Theme = ComboBox_Theme.SelectedItem.ToString
-            Load_Theme()
+            ModTheme.Apply(Params.Theme)
             Aff_Toggles()
         End If
         ModParam.Save(AppPath)
-    End Sub
-
-    ''' <summary>Sets the theme colours and pictures of Params.Theme, as the start-up does.</summary>
-    Private Sub Load_Theme()
-        For i As Integer = 0 To ModTheme.Themes.Count - 1
-            If Params.Theme = ModTheme.Themes(i).Name Then
-                ColorMenu = Color.FromArgb(ModTheme.Themes(i).ColorMenuBack)
-                ColorMenuText = Color.FromArgb(ModTheme.Themes(i).ColorMenuText)
-                ColorMenuSelect = Color.FromArgb(ModTheme.Themes(i).ColorMenuSelect)
-                ColorMenuSelectText = Color.FromArgb(ModTheme.Themes(i).ColorMenuSelectText)
-                ColorEnteteBack = Color.FromArgb(ModTheme.Themes(i).ColorEnteteBack)
-                ColorEnteteSep = Color.FromArgb(ModTheme.Themes(i).ColorEnteteSep)
-                ColorEnteteText = Color.FromArgb(ModTheme.Themes(i).ColorEnteteText)
-                ColorMainBack = Color.FromArgb(ModTheme.Themes(i).ColorMainBack)
-                ColorButtonBack = Color.FromArgb(ModTheme.Themes(i).ColorButtonBack)
-                ColorPointageNoWork = Color.FromArgb(ModTheme.Themes(i).ColorButton)
-                ColorPointageWork = Color.FromArgb(ModTheme.Themes(i).ColorButton1)
-                ColorPointagePause = Color.FromArgb(ModTheme.Themes(i).ColorButton2)
-                ColorPointageErreur = Color.FromArgb(ModTheme.Themes(i).ColorButton3)
-                ColorParamBack = Color.FromArgb(ModTheme.Themes(i).ColorParm)
-                ColorParamBackText = Color.FromArgb(ModTheme.Themes(i).ColorParmText)
-                ColorParamBackSub = Color.FromArgb(ModTheme.Themes(i).ColorParmSub)
-                ColorParamBackTextSub = Color.FromArgb(ModTheme.Themes(i).ColorParmSubText)
-                ColorButSelect = Color.FromArgb(ModTheme.Themes(i).ColorSelect)
-                PictureOn = If(ModTheme.Themes(i).PictureOn Is Nothing, Nothing, ByteArrayToImage(ModTheme.Themes(i).PictureOn))
-                PictureOff = If(ModTheme.Themes(i).PictureOff Is Nothing, Nothing, ByteArrayToImage(ModTheme.Themes(i).PictureOff))
-                PictureCheck = If(ModTheme.Themes(i).PictureCheck Is Nothing, Nothing, ByteArrayToImage(ModTheme.Themes(i).PictureCheck))
-                PictureUnCheck = If(ModTheme.Themes(i).PictureUnCheck Is Nothing, Nothing, ByteArrayToImage(ModTheme.Themes(i).PictureUnCheck))
-                PictureDay = If(ModTheme.Themes(i).PictureDay Is Nothing, Nothing, ByteArrayToImage(ModTheme.Themes(i).PictureDay))
-                PictureNight = If(ModTheme.Themes(i).PictureNight Is Nothing, Nothing, ByteArrayToImage(ModTheme.Themes(i).PictureNight))
-                Exit For
-            End If
-        Next
     End Sub
 
     Private Sub PictureBox_Restor_Click(sender As Object, e As EventArgs) Handles PictureBox_Restor.Click
@@ -213,7 +178,7 @@ Partial Public Class ParamOther
             Application.DoEvents()
             ModParam.Load(AppPath)
             ModLang.Load(Params.Langage)
-            Load_Theme()
+            ModTheme.Apply(Params.Theme)
             Aff_Param()
         End If
         FrmRecupSauvegarde.Dispose()
@@ -273,59 +238,8 @@ Partial Public Class ParamOther
 
     ''' <summary>Update check as the main form does it after start-up.</summary>
     Private Sub Button_Update_Click(sender As Object, e As EventArgs) Handles Button_Update.Click
-        Dim UpdateSoft As Integer = ModUpdate.NewUpdate("Pointeuse")
-        If UpdateSoft = 2 Then
-            FrmDialog.Type = 4
-            FrmDialog.Texte = Lang.RestartSoft
-            FrmDialog.ShowDialog()
-            If FrmDialog.DialogResult = DialogResult.OK Then
-                FrmDialog.Dispose()
-                AppRestart = True
-                ModParam.Save(AppPath)
-                Application.Restart()
-                Exit Sub
-            Else
-                FrmDialog.Dispose()
-            End If
-        End If
-
-        If File.Exists(Path.Combine(AppPath, "CheckVersion.xml")) = True AndAlso Licence > 0 Then
-            ModCheckVersion.Load(AppPath)
-            ModCheckVersion.CheckVersion.RemoveAll(Function(CheckVersion As ModCheckVersion.DefCheckVersion) CheckVersion.Logiciel <> "Pointeuse")
-            If Convert.ToDecimal(ModCheckVersion.CheckVersion(0).Version.ToString.PadRight(3, "0"c).Replace(".", String.Empty).Replace(",", String.Empty).Trim, System.Globalization.CultureInfo.CurrentCulture) / 100 > Params.VersionLogiciel Then
-                FrmDialog.Type = 6
-                FrmDialog.Texte = Lang.MajFound
-                FrmDialog.ShowDialog()
-                If FrmDialog.DialogResult = DialogResult.OK Then
-                    FrmDialog.Dispose()
-                    FrmUpdate.Message = $"{Lang.TitreSoftware} {ModCheckVersion.CheckVersion(0).Version.ToString.Replace(",", ".")}{vbCrLf}{vbCrLf}{Lang.DateName} : {ModCheckVersion.CheckVersion(0).DateVersion.ToShortDateString}{vbCrLf}{vbCrLf}{ModCheckVersion.CheckVersion(0).News}"
-                    FrmUpdate.Download = ModCheckVersion.CheckVersion(0).NameFTP
-                    FrmUpdate.ShowDialog()
-                    If FrmUpdate.ApplicationExit = True Then
-                        FrmUpdate.Dispose()
-                        If File.Exists(Path.Combine(AppPath, ModCheckVersion.CheckVersion(0).NameFTP.Replace("/Private/Setup/", String.Empty))) = True Then
-                            Using myProcess As New Process
-                                myProcess.StartInfo.Arguments = "/q"
-                                myProcess.StartInfo.FileName = Path.Combine(AppPath, ModCheckVersion.CheckVersion(0).NameFTP.Replace("/Private/Setup/", String.Empty))
-                                myProcess.Start()
-                            End Using
-                            ' The settings form closes and the main form then closes the program.
-                            CloseSoft = True
-                            FindForm().Close()
-                        End If
-                    Else
-                        FrmUpdate.Dispose()
-                    End If
-                Else
-                    FrmDialog.Dispose()
-                End If
-                Exit Sub
-            End If
-        End If
-        FrmDialog.Type = 1
-        FrmDialog.Texte = "Aucune mise à jour disponible."
-        FrmDialog.ShowDialog()
-        FrmDialog.Dispose()
+        ' The main window's update check does the work and offers what it finds, as on its own timer.
+        If Not FrmMain.BackgroundWorker_Update.IsBusy Then FrmMain.BackgroundWorker_Update.RunWorkerAsync()
     End Sub
 
 End Class

@@ -1,10 +1,6 @@
 ' Plain stand-in for the Google sign-in classes (Google.Apis.Auth) that ModGoogle calls. The real
 ' GoogleWebAuthorizationBroker opens a browser and waits for the user; sign-in services are not
 ' rebuilt here, so AuthorizeAsync hands back a credential at once and nothing is sent anywhere.
-Imports System.IO
-Imports System.Threading
-Imports Google.Apis.Http
-Imports Google.Apis.Util.Store
 
 Namespace Google.Apis.Auth.OAuth2
 

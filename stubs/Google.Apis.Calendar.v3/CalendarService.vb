@@ -1,8 +1,6 @@
 ' Plain stand-in for the Google Calendar v3 client library (Google.Apis.Calendar.v3), which is not served here.
 ' It talks to no server: CalendarService keeps every event inserted in the Shared list Inserted,
 ' so the program and its tests can read what would have been sent (summary, start, end).
-Imports Google.Apis.Calendar.v3.Data
-Imports Google.Apis.Services
 
 Namespace Google.Apis.Calendar.v3
 

@@ -1,5 +1,4 @@
 ' Small working replacement for the WlanCheck control: reads this machine's network state.
-Imports System.Net.NetworkInformation
 
 Namespace WlanCheck
     Public Class LanConnection

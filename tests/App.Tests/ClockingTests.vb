@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports AxZKFPEngXControl
-Imports Google.Apis.Calendar.v3
-
 ''' <summary>Issue 3: clocking by staff tile, barcode badge, fingerprint reader; service buttons; Google Calendar.</summary>
 Public Class ClockingTests
 

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports Microsoft.Win32
-
 ''' <summary>Issue 4: clock, screen saver, battery, network and internet indicators, weather, licence check, registration and About.</summary>
 Public Class LicenceTests
     ''' <summary>First start with the demo database; waits for the licence check the start runs.</summary>

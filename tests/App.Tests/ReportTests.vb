@@ -1,5 +1,3 @@
-Imports System.Data.SQLite
-
 ''' <summary>Issue 6: the report builders of ModPDF, the three scheduled reports of the main window and their mail.</summary>
 Public Class ReportTests
 

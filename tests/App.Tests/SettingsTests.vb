@@ -1,6 +1,3 @@
-Imports System.Data.SQLite
-Imports System.Xml
-
 ''' <summary>Issue 5: the settings and statistics screens, local backup and restore, theme and language switching.</summary>
 Public Class SettingsTests
 

@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
-Imports Microsoft.Win32
-
 ''' <summary>Runs tests as the program runs: on an STA UI thread, with a fresh data folder, answering the modal forms it opens.</summary>
 Public Module TestEnv
 
@@ -15,7 +11,7 @@ Public Module TestEnv
         ' never ran the program (the start's own check makes the demo trial), and what was there is put back.
         Dim savedRegistry As Dictionary(Of String, Dictionary(Of String, Object)) = SaveRegistry()
         Registry.CurrentUser.DeleteSubKeyTree(RegKey, False)
-        Dim ui As New Thread(Sub()
+        Dim ui As New Threading.Thread(Sub()
                                  Dim answerer As New System.Windows.Forms.Timer With {.Interval = 50}
                                  AddHandler answerer.Tick, AddressOf AnswerOpenForms
                                  answerer.Start()
@@ -33,7 +29,7 @@ Public Module TestEnv
                                      Answered.Clear()
                                  End Try
                              End Sub)
-        ui.SetApartmentState(ApartmentState.STA)
+        ui.SetApartmentState(Threading.ApartmentState.STA)
         ui.Start()
         ui.Join()
         RestoreRegistry(savedRegistry)
@@ -126,7 +122,7 @@ Public Module TestEnv
         Do Until condition()
             If watch.ElapsedMilliseconds > timeoutMs Then Return False
             Application.DoEvents()
-            Thread.Sleep(10)
+            Threading.Thread.Sleep(10)
         Loop
         Return True
     End Function

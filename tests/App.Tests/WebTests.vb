@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>Issue 7: the vendor's web service and FTP (data sync, update check, temp clean-up, web backup, messages).</summary>
 Public Class WebTests
 
