@@ -638,17 +638,17 @@ Partial Public Class FrmMain
         Dim Texte As String
         Dim Str As String = DateDiff(DateInterval.Day, Now, DateFinRegist) & " Licence Days"
         Select Case Licence
-            Case Licences.DemoNotRegister
+            Case EcLicence.Demo
                 Texte = Lang.Licence & " " & Lang.DemoNotRegister
-            Case Licences.DemoRegister
+            Case EcLicence.DemoEnregistrer
                 Texte = Lang.Licence & " " & Lang.DemoRegister
-            Case Licences.RegisterYear
+            Case EcLicence.Annee
                 Texte = Lang.Licence & " " & Lang.RegisterYear
-            Case Licences.RegisterMonth
+            Case EcLicence.Mois
                 Texte = Lang.Licence & " " & Lang.RegisterMonth
-            Case Licences.Test
+            Case EcLicence.Testeur
                 Texte = Lang.Licence & " Test"
-            Case Licences.RegisterAll
+            Case EcLicence.Full
                 Texte = Lang.Licence & " " & Lang.RegisterAll
                 Str = ""
             Case Else

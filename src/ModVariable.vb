@@ -19,16 +19,6 @@ Public Module ModVariable
         RTT = 8
     End Enum
 
-    ''' <summary>Licence states (same values as ModPostVersion.EcLicence).</summary>
-    Public Enum Licences
-        DemoNotRegister = 0
-        RegisterMonth = 1
-        RegisterYear = 2
-        RegisterAll = 3
-        Test = 4
-        DemoRegister = 10
-    End Enum
-
     ''' <summary>A web account of a staff member, as GetUserWeb returns it.</summary>
     Public Class DefUserWeb
         ''' <summary>Personnels.ID</summary>
@@ -52,8 +42,8 @@ Public Module ModVariable
     Public IDComputer As String = String.Empty
     Public Internet As Boolean = False
 
-    ''' <summary>Licence state, a Licences value (-1 = server error).</summary>
-    Public Licence As Integer = Licences.DemoNotRegister
+    ''' <summary>Licence state, a ModPostVersion.EcLicence value (-1 = server error).</summary>
+    Public Licence As Integer = EcLicence.Demo
     Public NotRegist As Boolean = False
     Public DateFinRegist As Date
 

@@ -163,7 +163,7 @@ Public Class LicenceTests
         RunUi(Sub()
                   Dim main As FrmMain = StartDemo()
                   Dim trialEnd As Date = Now.AddMonths(ModPostVersion.NbMonthFree)
-                  Assert.Equal(CInt(Licences.DemoNotRegister), Licence)
+                  Assert.Equal(CInt(EcLicence.Demo), Licence)
                   Assert.False(NotRegist)
                   Assert.InRange(DateFinRegist, trialEnd.AddMinutes(-2), trialEnd)
                   Assert.Equal(Color.OrangeRed, main.Button_Regist.BackColor)
@@ -253,10 +253,10 @@ Public Class LicenceTests
                                          about = a.Label_Version.Text & "|" & a.Label_Licence.Text
                                          a.Close()
                                      End Sub)
-                  Licence = Licences.Test
+                  Licence = EcLicence.Testeur
                   Click(main.PictureBox_About)
                   Assert.Equal("Version 1.84|" & Lang.Licence & " Test", about)
-                  Assert.True(Pump(Function() Licence = Licences.DemoNotRegister AndAlso Not main.BackgroundWorker_CheckLicence.IsBusy), "the licence was not checked again")
+                  Assert.True(Pump(Function() Licence = EcLicence.Demo AndAlso Not main.BackgroundWorker_CheckLicence.IsBusy), "the licence was not checked again")
               End Sub)
     End Sub
 
@@ -273,7 +273,7 @@ Public Class LicenceTests
                                                 shown.Add("FrmRegistration")
                                                 f.Close()
                                             End Sub)
-                  Licence = Licences.RegisterYear
+                  Licence = EcLicence.Annee
                   Dim ends As Date = Now.AddDays(3)
                   DateFinRegist = ends
                   Tick(main.Timer_Internet)

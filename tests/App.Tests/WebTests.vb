@@ -12,7 +12,7 @@ Public Class WebTests
         main.Timer_First.Interval = 600000
         main.Show()
         Assert.True(Pump(Function() main.Timer_First.Enabled AndAlso CDate(dateLogiciel.GetValue(main)) > Date.MinValue AndAlso Not main.BackgroundWorker_CheckLicence.IsBusy), "the licence checks of the start never ended")
-        Licence = Licences.RegisterMonth
+        Licence = EcLicence.Mois
         NotRegist = False
         DateFinRegist = Now.AddMonths(1)
         main.Timer_First.Interval = 10
