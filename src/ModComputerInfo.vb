@@ -41,14 +41,7 @@ Public Class ModComputerInfo
     End Property
 
     Public Function GetMD5Hash(Text As String) As String
-        Using Hasher As MD5 = MD5.Create()
-            Dim Hash As Byte() = Hasher.ComputeHash(Encoding.UTF8.GetBytes(Text))
-            Dim Builder As New StringBuilder()
-            For Each B As Byte In Hash
-                Builder.Append(B.ToString("x2"))
-            Next
-            Return Builder.ToString()
-        End Using
+        Return ConvMD5(Text)
     End Function
 
     Private Function ReadText(FileName As String) As String
