@@ -635,28 +635,11 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub Button_Regist_Click(sender As Object, e As EventArgs) Handles Button_Regist.Click
-        Dim Texte As String
         Dim Str As String = DateDiff(DateInterval.Day, Now, DateFinRegist) & " Licence Days"
-        Select Case Licence
-            Case EcLicence.Demo
-                Texte = Lang.Licence & " " & Lang.DemoNotRegister
-            Case EcLicence.DemoEnregistrer
-                Texte = Lang.Licence & " " & Lang.DemoRegister
-            Case EcLicence.Annee
-                Texte = Lang.Licence & " " & Lang.RegisterYear
-            Case EcLicence.Mois
-                Texte = Lang.Licence & " " & Lang.RegisterMonth
-            Case EcLicence.Testeur
-                Texte = Lang.Licence & " Test"
-            Case EcLicence.Full
-                Texte = Lang.Licence & " " & Lang.RegisterAll
-                Str = ""
-            Case Else
-                Texte = Lang.Licence & " ???"
-                Str = ""
-        End Select
+        ' A full licence has no end, and an unknown state no days to show.
+        If Licence = EcLicence.Full OrElse LicenceName(Licence) = "???" Then Str = ""
         FrmDialog.Type = 1
-        FrmDialog.Texte = Texte & vbCrLf & Str
+        FrmDialog.Texte = Lang.Licence & " " & LicenceName(Licence) & vbCrLf & Str
         FrmDialog.ShowDialog()
         FrmDialog.Dispose()
     End Sub

@@ -216,6 +216,26 @@ Public Module ModPostVersion
         End Select
     End Sub
 
+    ''' <summary>Name of a licence state as the licence button and About show it ("???" for an unknown state).</summary>
+    Public Function LicenceName(Etat As Integer) As String
+        Select Case Etat
+            Case EcLicence.Demo
+                Return Lang.DemoNotRegister
+            Case EcLicence.DemoEnregistrer
+                Return Lang.DemoRegister
+            Case EcLicence.Annee
+                Return Lang.RegisterYear
+            Case EcLicence.Mois
+                Return Lang.RegisterMonth
+            Case EcLicence.Testeur
+                Return "Test"
+            Case EcLicence.Full
+                Return Lang.RegisterAll
+            Case Else
+                Return "???"
+        End Select
+    End Function
+
     ' Postcode and town of the registration, one text as the server and the registry keep them.
     Private Function RegCPVille() As String
         Return (Params.RegCP & " " & Params.RegVille).Trim()
@@ -340,56 +360,39 @@ Public Module ModPostVersion
 
     ''' <summary>Clock records entered on the web portal: rows "&lt;br&gt;", fields "&lt;Champ&gt;"; "" on failure.</summary>
     Public Function GetData() As String
-        Dim GetDataRet As String
-        Try
-            Using webClient As New WebClient()
-                Dim nameValueCollection As New NameValueCollection() From {
-                    {"Token", MakeToken()},
-                    {"IDComputer", GetID()}
-                }
-                Dim responseBytes As Byte() = webClient.UploadValues(Decrypt(GetDtWeb), "POST", nameValueCollection)
-
-                Dim responsefromserver As String = (New System.Text.UTF8Encoding()).GetString(responseBytes)
-                Application.DoEvents()
-                Log_Write("Get Data Web :  " & responsefromserver)
-                If responsefromserver.Contains("error") OrElse responsefromserver.Contains("refused") Then
-                    GetDataRet = String.Empty
-                Else
-                    GetDataRet = responsefromserver
-                End If
-            End Using
-        Catch ex As Exception
-            Log_Write("Get Data Web : Error !!!" & vbCrLf & System.Reflection.MethodBase.GetCurrentMethod().Name & " : " & ex.Message)
-            GetDataRet = String.Empty
-        End Try
-        Return GetDataRet
+        Return GetWeb(GetDtWeb, "Get Data Web", "GetData")
     End Function
 
     ''' <summary>Web accounts of the staff: rows "&lt;br&gt;", fields "&lt;Champ&gt;"; "" on failure.</summary>
     Public Function GetUserWeb() As String
-        Dim GetUserWebRet As String
+        Return GetWeb(GetUserDtWeb, "Get User Web", "GetUserWeb")
+    End Function
+
+    ''' <summary>Posts the token and this computer's ID to the (encrypted) address and returns the reply; "" on failure.</summary>
+    Private Function GetWeb(Adresse As String, Titre As String, Nom As String) As String
+        Dim GetWebRet As String
         Try
             Using webClient As New WebClient()
                 Dim nameValueCollection As New NameValueCollection() From {
                     {"Token", MakeToken()},
                     {"IDComputer", GetID()}
                 }
-                Dim responseBytes As Byte() = webClient.UploadValues(Decrypt(GetUserDtWeb), "POST", nameValueCollection)
+                Dim responseBytes As Byte() = webClient.UploadValues(Decrypt(Adresse), "POST", nameValueCollection)
 
                 Dim responsefromserver As String = (New System.Text.UTF8Encoding()).GetString(responseBytes)
                 Application.DoEvents()
-                Log_Write("Get User Web :  " & responsefromserver)
+                Log_Write(Titre & " :  " & responsefromserver)
                 If responsefromserver.Contains("error") OrElse responsefromserver.Contains("refused") Then
-                    GetUserWebRet = String.Empty
+                    GetWebRet = String.Empty
                 Else
-                    GetUserWebRet = responsefromserver
+                    GetWebRet = responsefromserver
                 End If
             End Using
         Catch ex As Exception
-            Log_Write("Get User Web : Error !!!" & vbCrLf & System.Reflection.MethodBase.GetCurrentMethod().Name & " : " & ex.Message)
-            GetUserWebRet = String.Empty
+            Log_Write(Titre & " : Error !!!" & vbCrLf & Nom & " : " & ex.Message)
+            GetWebRet = String.Empty
         End Try
-        Return GetUserWebRet
+        Return GetWebRet
     End Function
 
     Public Function SendDataWeb(IDData As Integer, User As Integer, Debut As Date, Fin As Date, TypeValue As String, Type As Integer, Designation As String) As Boolean
