@@ -8,11 +8,9 @@ Public Class ClockingTests
         Return StartTests.StartMain(4)
     End Function
 
-    ''' <summary>The demo database as a set-up install has it (upgraded at its first start), changed by the SQL given, before the program starts.</summary>
+    ''' <summary>The shipped demo database on a set-up install, changed by the SQL given, before the program starts.</summary>
     Private Shared Sub DemoDatabaseBeforeStart(ParamArray sql() As String)
         IO.File.Copy(Path.Combine(Application.StartupPath, "Other", "Base.db3"), DataDB)
-        ModSQLite.UpdateTable()
-        ModSQLite.AddChampTable("Personnels", "Fingerprint TEXT")
         Params.VersionLogiciel = 1.84D
         For Each line As String In sql
             DbValue(line)

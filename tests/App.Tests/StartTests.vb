@@ -51,6 +51,19 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub LaterStart_OnShippedDemoDatabase_ShowsDemoTilesWithoutUpgrade()
+        RunUi(Sub()
+                  ' As after "restore the demo database" in the settings: current version, no first run.
+                  NewDataFolder()
+                  IO.File.Copy(Path.Combine(Application.StartupPath, "Other", "Base.db3"), DataDB)
+                  Params.FirtsRun = False
+                  Params.VersionLogiciel = 1.84D
+                  ModParam.Save(AppPath)
+                  StartMain(4)
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Reduce_Minimises_End_SavesLocallyWritesParamsAndCloses()
         RunUi(Sub()
                   Dim folder As String = NewDataFolder()
