@@ -532,6 +532,9 @@ Partial Public Class FrmMain
                         Main_HandleCreated(sender, e)
                     Else
                         FrmParametre.Dispose()
+                        ' Application.Restart has run the closing sequence and started the new instance; under Mono its quit
+                        ' ends only the settings' modal loop, so this instance ends here.
+                        If AppRestart Then End
                     End If
                 Else
                     FrmLogin.Dispose()
