@@ -124,7 +124,7 @@ namespace BelbeFen
 							DateTime Month = DateAndTime.Now.AddMonths(1);
 							if (ModParam.Params.RapportGlobalDelay == 0)
 								ModParam.Params.RapportGlobalDelay = 1;
-							ModParam.Params.DateRapportGlobal = new DateTime(Month.Year, Month.Month, ModParam.Params.RapportGlobalDelay, 0, 0, 0);
+							ModParam.Params.DateRapportGlobal = new DateTime(Month.Year, Month.Month, Math.Min(ModParam.Params.RapportGlobalDelay, DateTime.DaysInMonth(Month.Year, Month.Month)), 0, 0, 0);
 							break;
 					}
 				}
@@ -274,7 +274,7 @@ namespace BelbeFen
 								DateTime Month = DateAndTime.Now.AddMonths(1);
 								if (ModParam.Params.RapportUserDelay == 0)
 									ModParam.Params.RapportUserDelay = 1;
-								ModParam.Params.DateRapportUser = new DateTime(Month.Year, Month.Month, ModParam.Params.RapportUserDelay, 0, 0, 0);
+								ModParam.Params.DateRapportUser = new DateTime(Month.Year, Month.Month, Math.Min(ModParam.Params.RapportUserDelay, DateTime.DaysInMonth(Month.Year, Month.Month)), 0, 0, 0);
 								break;
 						}
 					}
@@ -312,7 +312,8 @@ namespace BelbeFen
 		{
 			DateTime DateRap = default(DateTime), DateFrom = default(DateTime), DateTo = default(DateTime);
 			Collection<string> Files, AdrMail;
-			string[] users = Strings.Split(ModSQLite.SelectRecord("Personnels", "Statuts", Conversions.ToString(99), "<>", "ID;Email;DateRapport;Name", "*", "", "", "=", "", "", "", "", ""), ";", -1, CompareMethod.Binary);
+			// Semicolons between addresses in Email are read as commas, so each row keeps its four fields.
+			string[] users = Strings.Split(ModSQLite.SelectRecord("Personnels", "Statuts", Conversions.ToString(99), "<>", "ID;Email;DateRapport;Name", "ID, REPLACE(Email, ';', ',') AS Email, DateRapport, Name", "", "", "=", "", "", "", "", ""), ";", -1, CompareMethod.Binary);
 			bool AllOk = false;
 			for (int i = 0, loopTo = users.Length - 4; i <= loopTo; i += 4)
 			{
@@ -338,6 +339,9 @@ namespace BelbeFen
 				{
 					if ((int)DateAndTime.Now.DayOfWeek != ModParam.Params.ActiveRapportForUserDays)
 					{
+						// The search spans at least the last seven days, so it always meets the report day.
+						if (DateRap > DateAndTime.Now.AddDays(-7d))
+							DateRap = DateAndTime.Now.AddDays(-7d);
 						int nDays = (int)DateAndTime.DateDiff(DateInterval.Day, DateRap, DateAndTime.Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1);
 						for (int j = nDays - 1; j >= 0; j -= 1)
 						{
@@ -390,11 +394,14 @@ namespace BelbeFen
 			int CountSend = ModSQLite.CountSendWebData(), CountUser = ModSQLite.CountSendWebUser();
 			Console.WriteLine("Send Data : " + Conversions.ToString(CountSend) + " Records");
 			Console.WriteLine("Send User : " + Conversions.ToString(CountUser) + " Records");
+			// Each pass takes the next pending row after the last one tried, so a failed one is not taken again.
+			string LastID = "0";
 			if (CountUser > 0)
 			{
 				for (int i = 0, loopTo = CountUser - 1; i <= loopTo; i++)
 				{
-					string[] Us = Strings.Split(ModSQLite.SelectRecord("Personnels", "Web", "", "=", "ID;Name;Service;Email;Statuts", "*", "", "", "=", "", "", "", "", "or Web is NULL Limit 1"), ";", -1, CompareMethod.Binary);
+					string[] Us = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", LastID, ">", "ID;Name;Service;Email;Statuts", "*", "", "", "=", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";", -1, CompareMethod.Binary);
+					LastID = Us[0];
 					Console.WriteLine("Send User ID : " + Us[0] + " (" + Conversions.ToString(i) + ")");
 					if (Us[0] != string.Empty && ModVariable.Internet && ModPostVersion.SendUserWeb(Conversions.ToInteger(Us[0]), Us[1], Us[2], Us[3], Conversions.ToInteger(Us[4])) == true)
 					{
@@ -403,7 +410,7 @@ namespace BelbeFen
 						ModSQLite.UpdateRecord("Personnels", Conversions.ToString(Conversions.ToInteger(Us[0])), "Web", ModSQLite.DateToDB(DateAndTime.Now, true), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "");
 					}
 
-					Worker.ReportProgress((int)Conversion.Int(i / (double)(CountSend + CountUser - 1) * 100d));
+					Worker.ReportProgress(CountSend + CountUser > 1 ? (int)Conversion.Int(i / (double)(CountSend + CountUser - 1) * 100d) : 100);
 					if (Worker.CancellationPending)
 						break;
 				}
@@ -411,9 +418,11 @@ namespace BelbeFen
 
 			if (CountSend > 0)
 			{
+				LastID = "0";
 				for (int i = 0, loopTo1 = CountSend - 1; i <= loopTo1; i++)
 				{
-					string[] Us = Strings.Split(ModSQLite.SelectRecord("Pointages", "Etat", "False", "=", "ID;IDUtilisateur;Debut;Fin;Type;Designation", "*", "", "", "=", "", "", "", "", "And (Web is NULL or Web='') Limit 1"), ";", -1, CompareMethod.Binary);
+					string[] Us = Strings.Split(ModSQLite.SelectRecord("Pointages", "Etat", "False", "=", "ID;IDUtilisateur;Debut;Fin;Type;Designation", "*", "ID", LastID, ">", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";", -1, CompareMethod.Binary);
+					LastID = Us[0];
 					Console.WriteLine("Send Data ID : " + Us[0] + " (" + Conversions.ToString(i) + ")");
 					if (Us[0] != string.Empty && ModVariable.Internet)
 					{
@@ -453,7 +462,8 @@ namespace BelbeFen
 						}
 					}
 
-					Worker.ReportProgress((int)Conversion.Int(i / (double)(CountSend + CountUser - 1) * 100d));
+					// Records follow the users in the combined progress.
+					Worker.ReportProgress(CountSend + CountUser > 1 ? (int)Conversion.Int((CountUser + i) / (double)(CountSend + CountUser - 1) * 100d) : 100);
 					if (Worker.CancellationPending)
 						break;
 				}

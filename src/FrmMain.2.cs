@@ -42,8 +42,8 @@ namespace BelbeFen
                 ModCheckVersion.Load(ModVariable.AppPath);
                 ModCheckVersion.CheckVersion.RemoveAll(CheckVersion => CheckVersion.Logiciel != "Pointeuse");
 
-                if (((decimal)Convert.ToDecimal(ModCheckVersion.CheckVersion[0].Version.ToString().PadRight(3, '0').
-                    Replace(".", string.Empty).Replace(",", string.Empty).Trim()) / 100) > ModParam.Params.VersionLogiciel)
+                if (ModCheckVersion.CheckVersion.Count > 0 && ((decimal)Convert.ToDecimal(ModCheckVersion.CheckVersion[0].Version.ToString().
+                    Replace(".", string.Empty).Replace(",", string.Empty).Trim().PadRight(3, '0')) / 100) > ModParam.Params.VersionLogiciel)
                 {
                     My.MyProject.Forms.FrmDialog.Type = 6;
                     My.MyProject.Forms.FrmDialog.Texte = ModLang.Lang.MajFound;

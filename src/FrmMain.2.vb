@@ -145,10 +145,9 @@ Partial Public Class FrmMain
                     Case 1 'Mensuel
                         Dim NextMonth As Date = Now.AddMonths(+1)
                         If Params.RapportGlobalDelay = 0 Then Params.RapportGlobalDelay = 1
-                        ' The next run is day RapportGlobalDelay of next month, at midnight. A
-                        ' value above that month's length makes the Date constructor throw, and
-                        ' Save below is then skipped.
-                        Params.DateRapportGlobal = New Date(NextMonth.Year, NextMonth.Month, Params.RapportGlobalDelay, 0, 0, 0)
+                        ' The next run is day RapportGlobalDelay of next month, at midnight, or
+                        ' that month's last day when it is shorter.
+                        Params.DateRapportGlobal = New Date(NextMonth.Year, NextMonth.Month, Math.Min(Params.RapportGlobalDelay, Date.DaysInMonth(NextMonth.Year, NextMonth.Month)), 0, 0, 0)
                 End Select
             Else
                 ' On a send failure, DateRapportGlobal is left unchanged.
@@ -322,9 +321,9 @@ Partial Public Class FrmMain
                         Case 1 'Mensuel
                             Dim NextMonth As Date = Now.AddMonths(+1)
                             If Params.RapportUserDelay = 0 Then Params.RapportUserDelay = 1
-                            ' Day RapportUserDelay must exist in next month, or the Date
-                            ' constructor throws.
-                            Params.DateRapportUser = New Date(NextMonth.Year, NextMonth.Month, Params.RapportUserDelay, 0, 0, 0)
+                            ' Day RapportUserDelay of next month, or its last day when it is
+                            ' shorter.
+                            Params.DateRapportUser = New Date(NextMonth.Year, NextMonth.Month, Math.Min(Params.RapportUserDelay, Date.DaysInMonth(NextMonth.Year, NextMonth.Month)), 0, 0, 0)
                     End Select
                 Else
                     Log_Write("Error Send Mail Rapport User...")
@@ -362,7 +361,8 @@ Partial Public Class FrmMain
 
         'Create Rapport for All User and Send a One User
 
-        Dim List As String() = Split(SelectRecord("Personnels", "Statuts", 99, "<>", "ID;Email;DateRapport;Name", "*", "", "", "=", "", "", "", "", ""), ";")
+        ' Semicolons between addresses in Email are read as commas, so each row keeps its four fields.
+        Dim List As String() = Split(SelectRecord("Personnels", "Statuts", 99, "<>", "ID;Email;DateRapport;Name", "ID, REPLACE(Email, ';', ',') AS Email, DateRapport, Name", "", "", "=", "", "", "", "", ""), ";")
 
         Dim ErrorSend As Boolean = False
 
@@ -409,6 +409,8 @@ Partial Public Class FrmMain
                 Else
 
                     'Search Last Day in Param
+                    ' The search spans at least the last seven days, so it always meets the report day.
+                    If DateRap > Now.AddDays(-7) Then DateRap = Now.AddDays(-7)
                     Dim DiffDay As Integer = DateDiff(DateInterval.Day, DateRap, Now)
 
                     Dim NewDate As Date = DateRap
@@ -555,10 +557,11 @@ Partial Public Class FrmMain
         'Send Data
 
         Dim CData = CountSendWebData()
-        ' Counts are taken once. Each iteration fetches the first pending row with Limit 1, and
-        ' only the Web update marks it as sent. A row that fails, or is skipped while offline, is
-        ' fetched again on the next iteration.
+        ' Counts are taken once. Each iteration fetches the next pending row after the last one
+        ' tried (by ID) with Limit 1, and only the Web update marks it as sent. A row that fails,
+        ' or is skipped while offline, stays pending for the next run.
         Dim CUData = CountSendWeb("Personnels")
+        Dim LastID As String = "0"
 
         Console.WriteLine("Send Data : " & CData & " Records")
         Console.WriteLine("Send User : " & CUData & " Records")
@@ -568,7 +571,8 @@ Partial Public Class FrmMain
             For i = 0 To CUData - 1
 
                 ' A pending user has Web empty or NULL.
-                Dim UData() As String = Strings.Split(SelectRecord("Personnels", "Web", "", "=", "ID;Name;Service;Email;Statuts;Picture;Type;WebPoint", "*", "", "", "=", "", "", "", "", "or Web is NULL Limit 1"), ";")
+                Dim UData() As String = Strings.Split(SelectRecord("Personnels", "ID", LastID, ">", "ID;Name;Service;Email;Statuts;Picture;Type;WebPoint", "*", "", "", "=", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";")
+                LastID = UData(0)
 
                 Console.WriteLine("Send User ID : " & UData(0) & " (" & i & ")")
 
@@ -610,10 +614,12 @@ Partial Public Class FrmMain
 
         If CData > 0 Then
 
+            LastID = "0"
             For i = 0 To CData - 1
 
                 ' A pending clock-in has Etat False and Web NULL or empty.
-                Dim CDat() As String = Strings.Split(SelectRecord("Pointages", "Etat", "False", "=", "ID;IDUtilisateur;Debut;Fin;Type;Designation", "*", "", "", "=", "", "", "", "", "And (Web is NULL or Web='') Limit 1"), ";")
+                Dim CDat() As String = Strings.Split(SelectRecord("Pointages", "Etat", "False", "=", "ID;IDUtilisateur;Debut;Fin;Type;Designation", "*", "ID", LastID, ">", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";")
+                LastID = CDat(0)
 
                 Console.WriteLine("Send Data ID : " & CDat(0) & " (" & i & ")")
 
@@ -648,7 +654,8 @@ Partial Public Class FrmMain
                 End If
 
                 Dim Moyen As Integer = 100
-                If CData + CUData > 1 Then Moyen = Int(i / (CData + CUData - 1) * 100)
+                ' Clock-ins follow the users in the combined progress.
+                If CData + CUData > 1 Then Moyen = Int((CUData + i) / (CData + CUData - 1) * 100)
                 WorkerSend.ReportProgress(Moyen)
                 If WorkerSend.CancellationPending = True Then Exit For
 

@@ -12,8 +12,10 @@ namespace BelbeFen
             int Y;
             int I;
 
+            while (Panel_Service.Controls.Count > 0) Panel_Service.Controls[0].Dispose();
             Panel_Service.Controls.Clear();
 
+            while (Panel_Personnel.Controls.Count > 0) Panel_Personnel.Controls[0].Dispose();
             Panel_Personnel.Controls.Clear();
             Select_Service = (-1).ToString();
 
@@ -142,6 +144,7 @@ namespace BelbeFen
         {
             BService but;
 
+            while (Panel_Personnel.Controls.Count > 0) Panel_Personnel.Controls[0].Dispose();
             Panel_Personnel.Controls.Clear();
             Select_Service = string.Empty;
             for (int I = 0, loopTo = Panel_Service.Controls.Count - 1; I <= loopTo; I += 1)

@@ -176,7 +176,9 @@ namespace BelbeFen
             int loopTo1 = Enumerable.Count(ModVariable.Pays) - 1;
             for (int i = 0; i <= loopTo1; i++)
             {
-                ImageList_Pays.Images.Add(Image.FromFile(ModVariable.Pays[i]));
+                // A copy goes to the list, so the flag file is released at once.
+                using (var Flag = Image.FromFile(ModVariable.Pays[i]))
+                    ImageList_Pays.Images.Add(new Bitmap(Flag));
                 var NameFile = new FileInfo(ModVariable.Pays[i]);
                 ModVariable.Pays[i] = NameFile.Name;
                 ModVariable.Pays[i] = ModVariable.Pays[i].Replace(".png", string.Empty).Replace("_", " ");
@@ -190,10 +192,12 @@ namespace BelbeFen
                 TableLayoutPanel_Main.ColumnStyles[2].Width = 30f;
                 TableLayoutPanel_Main.ColumnStyles[3].Width = 30f;
                 // The logo is read through a stream inside a using block, so the file handle is
-                // released once the image is built.
+                // released once the image is built; the picture box gets a copy, as an image read
+                // from a stream needs that stream for its life.
                 using (var fs = new FileStream(Path.Combine(ModVariable.AppPath, "logo.png"), FileMode.Open, FileAccess.Read))
+                using (var Logo = global::System.Drawing.Image.FromStream(fs))
                 {
-                    PictureBox_Logo.Image = global::System.Drawing.Image.FromStream(fs);
+                    PictureBox_Logo.Image = new Bitmap(Logo);
                 }
             }
 

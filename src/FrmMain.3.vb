@@ -161,6 +161,7 @@ Partial Public Class FrmMain
     ''' never shown.
     ''' </summary>
     Private Sub Aff_Bouton_Personnel(Optional TService As String = "") 'Affiche les boutons
+        For Each Old As Control In Panel_Personnel.Controls.Cast(Of Control).ToList() : Old.Dispose() : Next
         Panel_Personnel.Controls.Clear()
         Dim Xc As Integer = 0
         Dim Yc As Integer = 0
@@ -186,7 +187,7 @@ Partial Public Class FrmMain
                             ' rounded down; a 1000-wide panel gives 4 columns, so the fifth tile
                             ' wraps to Top 150. A panel narrower than 220 gives 0 columns, and
                             ' each tile then gets its own row, starting at Top 150.
-                            If Xc = Int(Panel_Personnel.Width / 220) Then
+                            If Xc >= Int(Panel_Personnel.Width / 220) Then
                                 Yc += 1
                                 Xc = 0
                             End If
@@ -393,7 +394,10 @@ Partial Public Class FrmMain
         ImageList_Pays.Images.Clear()
         Pays = IO.Directory.GetFiles(IO.Path.Combine(AppPath, "Flags"), "*.png")
         For i As Integer = 0 To Pays.Length - 1
-            ImageList_Pays.Images.Add(System.Drawing.Image.FromFile(Pays(i)))
+            ' A copy goes to the list, so the flag file is released at once.
+            Using Flag As Image = System.Drawing.Image.FromFile(Pays(i))
+                ImageList_Pays.Images.Add(New Bitmap(Flag))
+            End Using
             Dim NameFile As New IO.FileInfo(Pays(i))
             Pays(i) = NameFile.Name
             Pays(i) = Pays(i).Replace(".png", String.Empty).Replace("_", " ")
@@ -404,8 +408,9 @@ Partial Public Class FrmMain
             TableLayoutPanel_Main.ColumnStyles(1).Width = 40
             TableLayoutPanel_Main.ColumnStyles(2).Width = 30
             TableLayoutPanel_Main.ColumnStyles(3).Width = 30
-            Using fs As New IO.FileStream(IO.Path.Combine(AppPath, "logo.png"), IO.FileMode.Open, IO.FileAccess.Read)
-                PictureBox_Logo.Image = System.Drawing.Image.FromStream(fs)
+            ' The picture box gets a copy: an image read from a stream needs that stream for its life.
+            Using fs As New IO.FileStream(IO.Path.Combine(AppPath, "logo.png"), IO.FileMode.Open, IO.FileAccess.Read), Logo As Image = System.Drawing.Image.FromStream(fs)
+                PictureBox_Logo.Image = New Bitmap(Logo)
             End Using
         End If
 

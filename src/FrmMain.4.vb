@@ -325,7 +325,9 @@ Partial Public Class FrmMain
 
     Private Sub Aff_Bouton_Service()
 
+        For Each Old As Control In Panel_Service.Controls.Cast(Of Control).ToList() : Old.Dispose() : Next
         Panel_Service.Controls.Clear()
+        For Each Old As Control In Panel_Personnel.Controls.Cast(Of Control).ToList() : Old.Dispose() : Next
         Panel_Personnel.Controls.Clear()
 
         Select_Service = -1
@@ -436,6 +438,7 @@ Partial Public Class FrmMain
 
     Private Sub Bouttons_Service_Click(sender As Object, e As EventArgs)
 
+        For Each Old As Control In Panel_Personnel.Controls.Cast(Of Control).ToList() : Old.Dispose() : Next
         Panel_Personnel.Controls.Clear()
         Select_Service = String.Empty
 
@@ -493,6 +496,8 @@ Partial Public Class FrmMain
                 ZkFinger.EndEngine()
                 FrmDialog.Type = 2
                 FrmDialog.Texte = Lang.WarningFingerprintReader
+                FrmDialog.ShowDialog()
+                FrmDialog.Dispose()
 
                 Params.ActiveFingerprint = False
             End If
@@ -505,7 +510,9 @@ Partial Public Class FrmMain
 
     Private Sub Init_Personnel_Fingerprint()
 
+        ' The templates are loaded into a new cache, in place of the one freed.
         ZkFinger.FreeFPCacheDB(CInt(ZkMenoire))
+        ZkMenoire = ZkFinger.CreateFPCacheDB
 
         Using Rs As SQLiteConnection = New SQLiteConnection()
             Rs.ConnectionString = "Data Source=" & DataDB

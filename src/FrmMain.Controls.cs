@@ -155,6 +155,7 @@ namespace BelbeFen
 
     private void Aff_Bouton_Personnel(string TService = "")
     {
+      while (Panel_Personnel.Controls.Count > 0) Panel_Personnel.Controls[0].Dispose();
       Panel_Personnel.Controls.Clear();
       int x = 0;
       int y = 0;

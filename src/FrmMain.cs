@@ -178,13 +178,12 @@ namespace BelbeFen
             if (!ModVariable.NotRegist)
             {
                 My.MyProject.Forms.FrmLogin.ShowDialog();
-                // An empty password means the login was cancelled. The timer stays disabled on
-                // this early return.
+                // An empty password means the login was cancelled: back to the board.
                 if (My.MyProject.Forms.FrmLogin.Pass == string.Empty)
-                    return;
+                    My.MyProject.Forms.FrmLogin.Dispose();
                 // The built-in master password and the configured master password are both
                 // accepted.
-                if (My.MyProject.Forms.FrmLogin.Pass == ModCrypto.Decrypt("ENCRYPTED_MASTER_PASSWORD_PLACEHOLDER", "CRYPTO_KEY_PLACEHOLDER") | My.MyProject.Forms.FrmLogin.Pass == ModCrypto.Decrypt(ModParam.Params.Password_Master, "CRYPTO_KEY_PLACEHOLDER"))
+                else if (My.MyProject.Forms.FrmLogin.Pass == ModCrypto.Decrypt("ENCRYPTED_MASTER_PASSWORD_PLACEHOLDER", "CRYPTO_KEY_PLACEHOLDER") | My.MyProject.Forms.FrmLogin.Pass == ModCrypto.Decrypt(ModParam.Params.Password_Master, "CRYPTO_KEY_PLACEHOLDER"))
                 {
                     My.MyProject.Forms.FrmLogin.Dispose();
                     My.MyProject.Forms.FrmStatistique.ShowDialog();
@@ -224,6 +223,7 @@ namespace BelbeFen
                         My.MyProject.Forms.FrmLogin.Dispose();
                         // The staff buttons are cleared before settings open and rebuilt
                         // afterwards from the new parameters.
+                        while (Panel_Personnel.Controls.Count > 0) Panel_Personnel.Controls[0].Dispose();
                         Panel_Personnel.Controls.Clear();
                         My.MyProject.Forms.FrmParametre.ShowDialog();
                         // If the settings asked for a restart or a close, nothing is rebuilt here.
@@ -274,6 +274,7 @@ namespace BelbeFen
                             else
                             {
                                 TableLayoutPanel_Main.RowStyles[5].Height = 0;
+                                while (Panel_Service.Controls.Count > 0) Panel_Service.Controls[0].Dispose();
                                 Panel_Service.Controls.Clear();
                                 Aff_Bouton_Personnel();
                             }
@@ -295,9 +296,16 @@ namespace BelbeFen
                     else
                     {
                         My.MyProject.Forms.FrmLogin.Dispose();
+                        Timer_Hour.Enabled = true;
                     }
                     if (ModVariable.CloseSoft)
                         Close();
+                }
+                else
+                {
+                    // Cancelled: back to the board.
+                    My.MyProject.Forms.FrmLogin.Dispose();
+                    Timer_Hour.Enabled = true;
                 }
             }
             else
@@ -387,6 +395,7 @@ namespace BelbeFen
             }
             else
             {
+                while (Panel_Service.Controls.Count > 0) Panel_Service.Controls[0].Dispose();
                 Panel_Service.Controls.Clear();
                 TableLayoutPanel_Main.RowStyles[5].Height = 0;
                 Aff_Bouton_Personnel();

@@ -52,7 +52,7 @@ Partial Public Class FrmMain
         End If
 
         'Envoie de l'email
-        If Internet = True AndAlso Params.Email IsNot String.Empty AndAlso Licence > 0 AndAlso BackgroundWorker_DeleteTemps.IsBusy = False AndAlso NotRegist = False Then
+        If Internet = True AndAlso Params.Email <> String.Empty AndAlso Licence > 0 AndAlso BackgroundWorker_DeleteTemps.IsBusy = False AndAlso NotRegist = False Then
             If Params.ActiveRapportGlobal = True AndAlso Params.DateRapportGlobal < Now AndAlso SendRapGlobal = False Then
                 Log_Write("Rapport Global Do....")
                 SendRapGlobal = True
@@ -262,7 +262,7 @@ Partial Public Class FrmMain
         If File.Exists(Path.Combine(AppPath, "CheckVersion.xml")) = True AndAlso Licence > 0 Then
             ModCheckVersion.Load(AppPath)
             ModCheckVersion.CheckVersion.RemoveAll(Function(CheckVersion As ModCheckVersion.DefCheckVersion) CheckVersion.Logiciel <> "Pointeuse")
-            If Convert.ToDecimal(ModCheckVersion.CheckVersion(0).Version.ToString.PadRight(3, "0"c).Replace(".", String.Empty).Replace(",", String.Empty).Trim, System.Globalization.CultureInfo.CurrentCulture) / 100 > Params.VersionLogiciel Then
+            If ModCheckVersion.CheckVersion.Count > 0 AndAlso Convert.ToDecimal(ModCheckVersion.CheckVersion(0).Version.ToString.Replace(".", String.Empty).Replace(",", String.Empty).Trim.PadRight(3, "0"c), System.Globalization.CultureInfo.CurrentCulture) / 100 > Params.VersionLogiciel Then
                 FrmDialog.Type = 6
                 FrmDialog.Texte = Lang.MajFound
                 FrmDialog.ShowDialog()
@@ -480,6 +480,7 @@ Partial Public Class FrmMain
                 If FrmLogin.Pass = Decrypt("ENCRYPTED_MASTER_PASSWORD_PLACEHOLDER", "CRYPTO_KEY_PLACEHOLDER") Or FrmLogin.Pass = Decrypt(Params.Password_Master, "ENCRYPTION_KEY_PLACEHOLDER") Then
                     FrmLogin.Dispose()
                     ' The staff tiles are cleared before the settings open and rebuilt afterwards.
+                    For Each Old As Control In Panel_Personnel.Controls.Cast(Of Control).ToList() : Old.Dispose() : Next
                     Panel_Personnel.Controls.Clear()
                     FrmParametre.ShowDialog()
                     ' After a restart or close request nothing is rebuilt; the close happens below.
@@ -519,6 +520,7 @@ Partial Public Class FrmMain
                             Aff_Bouton_Personnel()
                         Else
                             TableLayoutPanel_Main.RowStyles(5).Height = 0
+                            For Each Old As Control In Panel_Service.Controls.Cast(Of Control).ToList() : Old.Dispose() : Next
                             Panel_Service.Controls.Clear()
                             Aff_Bouton_Personnel()
                         End If
@@ -612,6 +614,7 @@ Partial Public Class FrmMain
             Panel_Service.Controls(0).ForeColor = Color.Black
             Aff_Bouton_Personnel()
         Else
+            For Each Old As Control In Panel_Service.Controls.Cast(Of Control).ToList() : Old.Dispose() : Next
             Panel_Service.Controls.Clear()
             TableLayoutPanel_Main.RowStyles(5).Height = 0
             Aff_Bouton_Personnel()

@@ -512,9 +512,9 @@ Module ModPDF
         Dim CSVLine As String = String.Empty
         ' Total is in whole minutes. The two Unix-second values are integers, so dividing their
         ' difference by 60 is integer division and drops leftover seconds: 08:00 to 12:30 gives
-        ' 16200 / 60 = 270. A record with no Fin gives a NULL Total. A record belongs to the
+        ' 16200 / 60 = 270. A record with no Fin gives a Total of 0 and an empty end. A record belongs to the
         ' period in which its Debut falls, even if it ends after Fin.
-        Dim strSQL As String = "SELECT Debut,Fin, ((strftime('%s',fin) -strftime('%s',debut))/60) as Total, Pointages.Type as PType, Designation FROM Pointages, Personnels WHERE Pointages.IDUtilisateur=Personnels.ID AND Personnels.Name LIKE @Personnel_Base AND (Debut Between @Dateactiondeb and @Dateactionfin) AND Etat='False' ORDER BY Debut ASC"
+        Dim strSQL As String = "SELECT Debut,Fin, IFNULL((strftime('%s',fin) -strftime('%s',debut))/60, 0) as Total, Pointages.Type as PType, Designation FROM Pointages, Personnels WHERE Pointages.IDUtilisateur=Personnels.ID AND Personnels.Name LIKE @Personnel_Base AND (Debut Between @Dateactiondeb and @Dateactionfin) AND Etat='False' ORDER BY Debut ASC"
 
         Using L_Connect As New SQLiteConnection
             L_Connect.ConnectionString = "Data Source=" & DataDB
@@ -531,7 +531,7 @@ Module ModPDF
                         If L_reader.HasRows Then
                             CSVLine &= CType(L_reader("Debut"), Date).ToShortDateString & ";" &
                                 CType(L_reader("Debut"), Date).ToShortTimeString & ";" &
-                                CType(L_reader("Fin"), Date).ToShortTimeString & ";" &
+                                If(L_reader("Fin") Is DBNull.Value, "", CType(L_reader("Fin"), Date).ToShortTimeString) & ";" &
                                 L_reader("PType").ToString & ";"
                             Select Case L_reader("PType")
                                 Case EcStatut.Travail
@@ -645,7 +645,7 @@ Module ModPDF
                     L_Connect.Open()
                     ' Uses the same minute arithmetic and Etat filter as Return_Base, but matches
                     ' on IDUtilisateur, so only this one person's records appear.
-                    Dim strSQL As String = "SELECT Debut,Fin, ((strftime('%s',fin) -strftime('%s',debut))/60) as Total, Type, Designation FROM Pointages WHERE IDUtilisateur=@Personnel_Base AND Etat='False' AND (Debut Between @Dateactiondeb and @Dateactionfin) ORDER BY Debut ASC"
+                    Dim strSQL As String = "SELECT Debut,Fin, IFNULL((strftime('%s',fin) -strftime('%s',debut))/60, 0) as Total, Type, Designation FROM Pointages WHERE IDUtilisateur=@Personnel_Base AND Etat='False' AND (Debut Between @Dateactiondeb and @Dateactionfin) ORDER BY Debut ASC"
                     Using L_Commande As New SQLiteCommand(strSQL, L_Connect)
                         L_Commande.Parameters.AddWithValue("@Dateactiondeb", Date_Debut)
                         L_Commande.Parameters.AddWithValue("@Dateactionfin", Date_Fin)
@@ -656,7 +656,7 @@ Module ModPDF
                                     Dim Ligne(MaxCol) As String
                                     Ligne(0) = CType(L_reader("Debut"), Date).ToShortDateString
                                     Ligne(1) = CType(L_reader("Debut"), Date).ToShortTimeString
-                                    Ligne(2) = CType(L_reader("Fin"), Date).ToShortTimeString
+                                    Ligne(2) = If(L_reader("Fin") Is DBNull.Value, "", CType(L_reader("Fin"), Date).ToShortTimeString)
                                     Select Case L_reader("Type")
                                         Case EcStatut.Travail
                                             Ligne(3) = Lang.Work
@@ -685,7 +685,7 @@ Module ModPDF
                                         Case Else
                                             Ligne(3) = "???"
                                     End Select
-                                    ' Total is NULL when Fin is NULL, and the row then shows
+                                    ' Total is 0 when Fin is NULL (IFNULL), and the row then shows
                                     ' "000:00". A NULL designation shows as an empty cell.
                                     If L_reader("Total") IsNot DBNull.Value Then
                                         Ligne(4) = Conv_Text_Minute(L_reader("Total"), False, 3)
@@ -982,7 +982,7 @@ Module ModPDF
                 Using L_Connect As New SQLiteConnection
                     L_Connect.ConnectionString = "Data Source=" & DataDB
                     L_Connect.Open()
-                    Dim strSQL As String = "SELECT Debut,Fin, ((strftime('%s',fin) -strftime('%s',debut))/60) as Total, Type, Designation FROM Pointages WHERE IDUtilisateur=@Personnel_Base AND Etat='False' AND (Debut Between @Dateactiondeb and @Dateactionfin) ORDER BY Debut ASC"
+                    Dim strSQL As String = "SELECT Debut,Fin, IFNULL((strftime('%s',fin) -strftime('%s',debut))/60, 0) as Total, Type, Designation FROM Pointages WHERE IDUtilisateur=@Personnel_Base AND Etat='False' AND (Debut Between @Dateactiondeb and @Dateactionfin) ORDER BY Debut ASC"
                     Using L_Commande As New SQLiteCommand(strSQL, L_Connect)
                         L_Commande.Parameters.AddWithValue("@Dateactiondeb", Date_Debut)
                         L_Commande.Parameters.AddWithValue("@Dateactionfin", Date_Fin)
@@ -993,7 +993,7 @@ Module ModPDF
                                     Dim Ligne(MaxCol) As String
                                     Ligne(0) = CType(L_reader("Debut"), Date).ToShortDateString
                                     Ligne(1) = CType(L_reader("Debut"), Date).ToShortTimeString
-                                    Ligne(2) = CType(L_reader("Fin"), Date).ToShortTimeString
+                                    Ligne(2) = If(L_reader("Fin") Is DBNull.Value, "", CType(L_reader("Fin"), Date).ToShortTimeString)
                                     Select Case L_reader("Type")
                                         Case EcStatut.Travail
                                             Ligne(3) = Lang.Work
@@ -1636,10 +1636,10 @@ Module ModPDF
                     Exit For
                 End If
             Next
-            ' Keeps the first PosLetter characters and ends them with a single period. PosLetter
-            ' is the length of the shortest prefix that was too wide with "..." added. The result
-            ' is narrower than that failed attempt by two periods, but it is not measured again.
-            Texte = Texte.Substring(0, PosLetter) & "."
+            ' Keeps the first PosLetter - 1 characters and ends them with a single period. PosLetter
+            ' is the length of the shortest prefix that was too wide with "..." added, so the
+            ' prefix one character shorter fits with "..." and so with ".".
+            Texte = Texte.Substring(0, PosLetter - 1) & "."
         End If
         Return Texte
     End Function
@@ -1942,6 +1942,7 @@ Module ModPDF
                             Dim imgQrCode As XImage
                             Using ImgSelect As New MemoryStream
                                 CodeBar.Save(ImgSelect, Imaging.ImageFormat.Png)
+                                CodeBar.Dispose()
                                 imgQrCode = XImage.FromStream(ImgSelect)
                             End Using
                             L_Gfx.DrawImage(imgQrCode, X + 10, Y + 70 + 2, 260, 70)

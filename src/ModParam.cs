@@ -52,11 +52,11 @@ namespace BelbeFen
                 ModVariable.Log_Write(System.Reflection.MethodBase.GetCurrentMethod().Name + " : " + exception.Message);
                 // The splash screen is closed first so the dialogs below are not hidden behind it.
                 My.MyProject.Forms.FrmSplashScreen.Fermeture();
-                // This tests the settings held before this call, not the unreadable file. On the
-                // very first Load, Params still has constructor defaults with FirtsRun true, so a
-                // missing file is silently replaced by defaults. The restore prompt appears only
-                // when a previously loaded set had FirtsRun false.
-                if (!Params.FirtsRun)
+                // This tests the settings held before this call. On the very first Load, Params
+                // still has constructor defaults with FirtsRun true, so a missing file is silently
+                // replaced by defaults; a file that exists but can't be read asks first, as does
+                // any failure once a set with FirtsRun false was loaded.
+                if (!Params.FirtsRun || File.Exists(Path.Combine(Rep, "Params.xml")))
                 {
                     ModVariable.Log_Write("Erreur: Chargement XML : " + "\r\n" + exception.Message);
                     My.MyProject.Forms.FrmDialog.Texte = ModLang.Lang.Erreur_Parms + "\r\n" + ModLang.Lang.DataBaseRescu;
@@ -102,8 +102,8 @@ namespace BelbeFen
                 }
                 else
                 {
-                    // With FirtsRun true, the current values, normally the constructor defaults,
-                    // are written with no prompt.
+                    // With FirtsRun true and no file yet, the current values, normally the
+                    // constructor defaults, are written with no prompt.
                     Save(ModVariable.AppPath);
                 }
                 // Clears the error state set on entry to the catch, matching the Visual Basic

@@ -236,9 +236,9 @@ Public Module ModParam
             FrmSplashScreen.Fermeture()
 
             ' Params is not replaced when deserializing fails, so this reads the values held
-            ' before the call. On a first load those are the defaults, where FirtsRun is True, so
-            ' defaults are written with no prompt.
-            If Not Params.FirtsRun Then
+            ' before the call. On a first load those are the defaults, where FirtsRun is True: with
+            ' no file yet, defaults are written with no prompt; an unreadable file asks first.
+            If Not Params.FirtsRun OrElse File.Exists(Path.Combine(Rep, "Params.xml")) Then
                 Log_Write("Erreur: Chargement XML : " + vbCrLf + ex.Message)
                 FrmDialog.Texte = Lang.Erreur_Parms + vbCrLf + Lang.DataBaseRescu
                 FrmDialog.Type = 0

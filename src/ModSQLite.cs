@@ -900,11 +900,11 @@ namespace BelbeFen
                 {
                     cnn.ConnectionString = "Data Source=" + ModVariable.DataDB;
                     cnn.Open();
-                    // Each date part of Debut is compared with the same part of 'now'. In SQLite,
-                    // 'now' is UTC, while Debut is compared exactly as it was stored. Etat is
+                    // Each date part of Debut is compared with the same part of 'now', taken in
+                    // local time as Debut is stored. Etat is
                     // compared with the text 'False', so only rows whose Etat was written as that
                     // string are counted.
-                    using (SQLiteCommand cmd = new SQLiteCommand("SELECT Count(*) From Pointages Where IDUtilisateur=@Champ1 and Type=@Champ2 and strftime('%Y',Debut)=strftime('%Y','now') and strftime('%m',Debut)=strftime('%m','now') and strftime('%d',Debut)=strftime('%d','now') and Etat='False'", cnn))
+                    using (SQLiteCommand cmd = new SQLiteCommand("SELECT Count(*) From Pointages Where IDUtilisateur=@Champ1 and Type=@Champ2 and strftime('%Y',Debut)=strftime('%Y','now','localtime') and strftime('%m',Debut)=strftime('%m','now','localtime') and strftime('%d',Debut)=strftime('%d','now','localtime') and Etat='False'", cnn))
                     {
                         cmd.Parameters.AddWithValue("@Champ1", ID);
                         cmd.Parameters.AddWithValue("@Champ2", Type);

@@ -476,10 +476,10 @@ Public Module ModSQLite
 				connexion.ConnectionString = "Data Source=" & DataDB
 				connexion.Open()
 				' Counts only today's rows whose Etat is stored as the text 'False'. strftime
-				' needs Debut in a form SQLite can parse, such as the output of DateToDB. SQLite
-				' evaluates 'now' in UTC, so "today" here is the UTC date. The result is only
+				' needs Debut in a form SQLite can parse, such as the output of DateToDB. 'now' is
+				' taken in local time, as Debut is stored, so "today" is the local date. The result is only
 				' whether the count is above zero.
-				Using command As New SQLite.SQLiteCommand("SELECT Count(*) From Pointages Where IDUtilisateur=@Champ1 and Type=@Champ2 and strftime('%Y',Debut)=strftime('%Y','now') and strftime('%m',Debut)=strftime('%m','now') and strftime('%d',Debut)=strftime('%d','now') and Etat='False'", connexion)
+				Using command As New SQLite.SQLiteCommand("SELECT Count(*) From Pointages Where IDUtilisateur=@Champ1 and Type=@Champ2 and strftime('%Y',Debut)=strftime('%Y','now','localtime') and strftime('%m',Debut)=strftime('%m','now','localtime') and strftime('%d',Debut)=strftime('%d','now','localtime') and Etat='False'", connexion)
 					command.Parameters.AddWithValue("@Champ1", ID)
 					command.Parameters.AddWithValue("@Champ2", Type)
 					RetData = command.ExecuteScalar

@@ -28,13 +28,14 @@ Namespace AxZKFPEngXControl
             Return LastHandle
         End Function
 
-        ' Drops the templates kept under this handle; the handle can be filled again.
+        ' Drops the templates kept under this handle; the handle is no longer valid.
         Public Sub FreeFPCacheDB(fpcHandle As Integer)
             Caches.Remove(fpcHandle)
         End Sub
 
+        ' Keeps the template under a cache made by CreateFPCacheDB (1); a freed or unknown cache takes none (0).
         Public Function AddRegTemplateStrToFPCacheDBEx(fpcHandle As Integer, FPID As Integer, pRegTemplateStr As String, pRegTemplate10Str As String) As Integer
-            If Not Caches.ContainsKey(fpcHandle) Then Caches(fpcHandle) = New Dictionary(Of Integer, String())
+            If Not Caches.ContainsKey(fpcHandle) Then Return 0
             Caches(fpcHandle)(FPID) = New String() {pRegTemplateStr, pRegTemplate10Str}
             Return 1
         End Function

@@ -286,8 +286,10 @@ Public Class ClockingTests
                   Click(main.Panel_Service.Controls.OfType(Of BService).First())
                   Assert.Equal(16, main.Panel_Personnel.Controls.Count)
 
-                  ' Paging: the + button shows the services after the last one of page 1.
+                  ' Paging: the + button shows the services after the last one of page 1; the old buttons and tiles are freed.
+                  Dim replaced As List(Of Control) = main.Panel_Service.Controls.Cast(Of Control).Concat(main.Panel_Personnel.Controls.Cast(Of Control)).ToList()
                   Click(main.Panel_Service.Controls.OfType(Of Button).Single())
+                  Assert.All(replaced, Sub(c) Assert.True(c.IsDisposed))
                   Dim page2 As List(Of String) = services()
                   Assert.DoesNotContain(Lang.AllWoker, page2)
                   Assert.NotEmpty(page2)

@@ -145,6 +145,21 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub Statistics_RecordWithoutEnd_UserPdfAndCsvStillMadeWithAnEmptyEnd()
+        RunUi(Sub()
+                  Dim shown As New List(Of String)
+                  Dim stat As FrmStatistique = OpenStatistics(shown)
+                  DbValue("INSERT INTO Pointages (IDUtilisateur, Debut, Type, Etat) VALUES (1, '2026-12-09 06:00:00', 1, 'False')")
+                  stat.ListView_Personnel.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Alice Martin").Selected = True
+                  stat.Button_PDF.PerformClick()
+                  Assert.Contains("Alice Martin", PdfText(Path.Combine(Params.Repertoire_PDF, "POINT_" & WeekName & "_Alice Martin.pdf")))
+                  stat.Button_CSV.PerformClick()
+                  Dim csv As String() = IO.File.ReadAllLines(Path.Combine(Params.Repertoire_PDF, "POINT_" & WeekName & "_Alice Martin.csv"))
+                  Assert.Contains(csv, Function(l) l.StartsWith(New Date(2026, 12, 9).ToShortDateString & ";" & New Date(2026, 12, 9, 6, 0, 0).ToShortTimeString & ";;" & Lang.Work & ";000:00;"))
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Statistics_StaffListAndBadgeCards_NamesAndOneBarcodePerBadge()
         RunUi(Sub()
                   Dim shown As New List(Of String)
@@ -283,7 +298,7 @@ Public Class ReportTests
     Public Sub HourTimer_ReportForEachUser_OnlyStaffWithAnEmailGetLastWeekAndFailedSendStaysDue()
         RunUi(Sub()
                   Dim main As FrmMain = StartDemo()
-                  DbValue("UPDATE Personnels SET Email = @p0 WHERE Name = 'Alice Martin'", "alice@example.org")
+                  DbValue("UPDATE Personnels SET Email = @p0 WHERE Name = 'Alice Martin'", "alice@example.org;alice.martin@example.org")
                   BehindLicence(main)
                   Params.ActiveRapportForUserDays = CInt(Now.DayOfWeek)
                   Params.ActiveRapportForUser = True
@@ -295,6 +310,23 @@ Public Class ReportTests
                   Assert.Contains("Alice Martin", PdfText(Path.Combine(Params.Repertoire_PDF, "POINT_" & period & "_Alice Martin.pdf")))
                   Assert.Single(Directory.GetFiles(Params.Repertoire_PDF, "POINT_*.pdf"))
                   Assert.Equal(DBNull.Value, DbValue("SELECT DateRapport FROM Personnels WHERE Name = 'Alice Martin'"))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HourTimer_ReportForEachUser_DueTodayOffTheReportDay_WeekBeforeTheLastReportDay()
+        RunUi(Sub()
+                  Dim main As FrmMain = StartDemo()
+                  DbValue("UPDATE Personnels SET Email = @p0, DateRapport = @p1 WHERE Name = 'Bernard Petit'", "bernard@example.org", DateToDB(Now.AddMinutes(-1), True))
+                  BehindLicence(main)
+                  Params.ActiveRapportForUserDays = CInt(Now.AddDays(-1).DayOfWeek)
+                  Params.ActiveRapportForUser = True
+                  Assert.True(Pump(Function() LogText().Contains("Error Send Mail Rapport for User to : Bernard Petit"), 60000), LogText())
+                  Pump(Function() Not main.BackgroundWorker_RapportForUser.IsBusy, 3000)
+
+                  ' Report day yesterday: the seven days before it.
+                  Dim period As String = DayName(Now.AddDays(-8)) & DayName(Now.AddDays(-2))
+                  Assert.Contains("Bernard Petit", PdfText(Path.Combine(Params.Repertoire_PDF, "POINT_" & period & "_Bernard Petit.pdf")))
               End Sub)
     End Sub
 

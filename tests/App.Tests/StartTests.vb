@@ -117,7 +117,28 @@ Public Class StartTests
                   Restart()
                   AnswerOk("FrmDialog")
                   Answer("FrmRecupSauvegarde", Sub(f) DirectCast(f, FrmRecupSauvegarde).Button_OK.PerformClick())
+                  main = StartMain(4)
+                  main.Close()
+                  Assert.True(Pump(Function() main.IsDisposed))
+
+                  ' Params.xml can't be read: the error asks first, then the newest local backup of it is restored.
+                  ' (The closes above fell in one second: their backups share one name. This one holds the settings as last saved.)
+                  SauveLocal("Params.xml", False)
+                  IO.File.WriteAllText(Path.Combine(AppPath, "Params.xml"), "<DefPointage><FirtsRun>")
+                  Restart()
+                  Dim unreadable As String = Lang.Erreur_Parms & vbCrLf & Lang.DataBaseRescu
+                  shown.Clear()
+                  Answer("FrmFirtsRun", Sub(f)
+                                            shown.Add(f.Name)
+                                            f.DialogResult = DialogResult.OK
+                                        End Sub)
+                  Answer("FrmDialog", Sub(f)
+                                          shown.Add(DirectCast(f, FrmDialog).Texte)
+                                          f.DialogResult = DialogResult.OK
+                                      End Sub)
                   StartMain(4)
+                  Assert.Equal({unreadable}, shown)
+                  Assert.False(Params.FirtsRun)
               End Sub)
     End Sub
 

@@ -42,6 +42,10 @@ Public Class WebTests
                   Params.ActiveWebPoint = True
                   Params.ListDelWeb.Add(7)
                   Dim failure As Exception = Nothing, done As Boolean = False, barShown As Boolean = False
+                  ' Each pending row is tried once, though the server refuses the first.
+                  Dim console As New StringWriter()
+                  Dim consoleBefore As TextWriter = System.Console.Out
+                  System.Console.SetOut(TextWriter.Synchronized(console))
                   AddHandler main.BackgroundWorker_DataWeb.ProgressChanged, Sub(s, e) barShown = barShown OrElse (main.BProgBar_Web.Visible AndAlso main.BProgBar_Web.Value = e.ProgressPercentage)
                   AddHandler main.BackgroundWorker_DataWeb.RunWorkerCompleted, Sub(s, e)
                                                                                    failure = e.Error
@@ -50,6 +54,10 @@ Public Class WebTests
                   ' Timer_Hour_Tick starts the sync once it is switched on.
                   Params.ActiveWebData = True
                   Assert.True(Pump(Function() done, 120000), "the data sync never ended")
+                  System.Console.SetOut(consoleBefore)
+                  Dim tried = Function(prefix As String) Text.RegularExpressions.Regex.Matches(console.ToString(), prefix & "(\d+) \(").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToList()
+                  Assert.Equal(4, tried("Send User ID : ").Distinct().Count())
+                  Assert.Equal(CInt(before), tried("Send Data ID : ").Distinct().Count())
                   Assert.Null(failure)
                   Assert.True(barShown, "BProgBar_Web never showed the progress")
                   Assert.False(main.BProgBar_Web.Visible)
@@ -107,7 +115,7 @@ Public Class WebTests
                   Dim main As FrmMain = FirstStart()
                   ModCheckVersion.CheckVersion = New List(Of ModCheckVersion.DefCheckVersion) From {
                       New ModCheckVersion.DefCheckVersion With {.Logiciel = "Agenda", .Version = 9.99D, .NameFTP = "/Private/Setup/Agenda.exe"},
-                      New ModCheckVersion.DefCheckVersion With {.Logiciel = "Pointeuse", .Version = 1.85D, .NameFTP = "/Private/Setup/Pointeuse.exe", .News = "Corrections"}}
+                      New ModCheckVersion.DefCheckVersion With {.Logiciel = "Pointeuse", .Version = 1.9D, .NameFTP = "/Private/Setup/Pointeuse.exe", .News = "Corrections"}}
                   ModCheckVersion.Save(AppPath)
                   Dim dialogs As New List(Of String)
                   Answer("FrmDialog", Sub(f)
@@ -127,7 +135,7 @@ Public Class WebTests
                                       End Sub)
                   TickInternet(main)
                   Assert.Equal("6:" & Lang.MajFound, dialogs.FirstOrDefault())
-                  Assert.Contains("1.85", message)
+                  Assert.Contains("1.9", message)
                   Assert.Contains("Corrections", message)
                   Assert.Equal("/Private/Setup/Pointeuse.exe", download)
                   ' The download fails at the FTP: a warning, ApplicationExit stays False.
@@ -139,6 +147,16 @@ Public Class WebTests
                   Assert.False(CloseSoft)
                   Assert.False(main.IsDisposed)
                   Assert.True(main.Visible)
+
+                  ' A version file with no entry for this program: no offer, and the program goes on.
+                  ModCheckVersion.CheckVersion.RemoveAll(Function(v) v.Logiciel = "Pointeuse")
+                  ModCheckVersion.Save(AppPath)
+                  Dim checkedAgain As Boolean = False
+                  AddHandler main.BackgroundWorker_Update.RunWorkerCompleted, Sub(s, e) checkedAgain = True
+                  main.BackgroundWorker_Update.RunWorkerAsync()
+                  Assert.True(Pump(Function() checkedAgain, 60000))
+                  Assert.Equal(2, dialogs.Count)
+                  Assert.False(main.IsDisposed)
               End Sub)
     End Sub
 
