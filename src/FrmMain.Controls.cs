@@ -183,7 +183,7 @@ namespace BelbeFen
             {
               if (rdr.HasRows == true)
               {
-                if (x == Conversion.Int(Panel_Personnel.Width / 220d))
+                if (x >= Conversion.Int(Panel_Personnel.Width / 220d))
                 {
                   y = checked(y + 1);
                   x = 0;
