@@ -982,7 +982,7 @@ Module ModPDF
                 Using L_Connect As New SQLiteConnection
                     L_Connect.ConnectionString = "Data Source=" & DataDB
                     L_Connect.Open()
-                    Dim strSQL As String = "SELECT Debut,Fin, IFNULL((strftime('%s',fin) -strftime('%s',debut))/60, 0) as Total, Type, Designation FROM Pointages WHERE IDUtilisateur=@Personnel_Base AND Etat='False' AND (Debut Between @Dateactiondeb and @Dateactionfin) ORDER BY Debut ASC"
+                    Dim strSQL As String = "SELECT Debut,Fin, ((strftime('%s',fin) -strftime('%s',debut))/60) as Total, Type, Designation FROM Pointages WHERE IDUtilisateur=@Personnel_Base AND Etat='False' AND (Debut Between @Dateactiondeb and @Dateactionfin) ORDER BY Debut ASC"
                     Using L_Commande As New SQLiteCommand(strSQL, L_Connect)
                         L_Commande.Parameters.AddWithValue("@Dateactiondeb", Date_Debut)
                         L_Commande.Parameters.AddWithValue("@Dateactionfin", Date_Fin)
