@@ -1,4 +1,4 @@
-''' <summary>Issue 3: clocking by staff tile, barcode badge, fingerprint reader; service buttons; Google Calendar.</summary>
+''' <summary>Clocking by staff tile, barcode badge, fingerprint reader; service buttons; Google Calendar.</summary>
 Public Class ClockingTests
 
     ''' <summary>A first start on the demo database.</summary>

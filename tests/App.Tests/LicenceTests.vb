@@ -1,4 +1,4 @@
-''' <summary>Issue 4: clock, screen saver, battery, network and internet indicators, weather, licence check, registration and About.</summary>
+''' <summary>Clock, screen saver, battery, network and internet indicators, weather, licence check, registration and About.</summary>
 Public Class LicenceTests
     ''' <summary>First start with the demo database; waits for the licence check the start runs.</summary>
     Private Shared Function StartDemo() As FrmMain
@@ -25,7 +25,7 @@ Public Class LicenceTests
         Return main.Panel_Personnel.Controls.Cast(Of BPointage).First(Function(b) b.Text1 = name)
     End Function
 
-    ' ---- Job 1: clock, board refresh, screen saver ----
+    ' ---- Clock, board refresh, screen saver ----
 
     <Fact>
     Public Sub Clock_HeaderShowsTimeIn24hThen12h()
@@ -68,7 +68,7 @@ Public Class LicenceTests
               End Sub)
     End Sub
 
-    ' ---- Job 2: battery ----
+    ' ---- Battery ----
 
     <Fact>
     Public Sub Battery_IconFollowsThisMachinesPowerStatus_AlsoAfterTheSettings()
@@ -101,7 +101,7 @@ Public Class LicenceTests
               End Sub)
     End Sub
 
-    ' ---- Job 3: network mode and internet ----
+    ' ---- Network mode and internet ----
 
     <Fact>
     Public Sub Network_AnotherStationsReloadRequest_ReloadsSettingsAndBoardThenClearsIt()
@@ -156,7 +156,7 @@ Public Class LicenceTests
               End Sub)
     End Sub
 
-    ' ---- Jobs 4 and 5: weather settings and the licence check of a first start ----
+    ' ---- Weather settings and the licence check of a first start ----
 
     <Fact>
     Public Sub LicenceCheck_FirstStart_DemoWithTrialOfNbMonthFreeInRegistry_WeatherGetsItsSettings()
@@ -213,7 +213,7 @@ Public Class LicenceTests
               End Sub)
     End Sub
 
-    ' ---- Job 6: licence info, registration, About ----
+    ' ---- Licence info, registration, About ----
 
     <Fact>
     Public Sub LicenceInfo_Registration_About_ShowTheDemoAndKeepTheCompany()

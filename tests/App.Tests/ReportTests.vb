@@ -1,4 +1,4 @@
-''' <summary>Issue 6: the report builders of ModPDF, the three scheduled reports of the main window and their mail.</summary>
+''' <summary>The report builders of ModPDF, the three scheduled reports of the main window and their mail.</summary>
 Public Class ReportTests
 
     ' A week of the demo records (Monday 7 to Friday 11 December 2026).
@@ -97,7 +97,7 @@ Public Class ReportTests
         Internet = True
     End Sub
 
-    ' ---- Job 2: report builders, through the statistics screen ----
+    ' ---- Report builders, through the statistics screen ----
 
     <Fact>
     Public Sub Statistics_UserAndGlobalReports_PdfAndCsvHoldTheRecordsAndTheirTotals()
@@ -186,7 +186,7 @@ Public Class ReportTests
               End Sub)
     End Sub
 
-    ' ---- Job 1: FrmSendMail, from a builder's own mail offer ----
+    ' ---- FrmSendMail, from a builder's own mail offer ----
 
     <Fact>
     Public Sub StaffList_MailAccepted_SendMailSendsOnShowAndTheFailureIsLogged()
@@ -212,7 +212,7 @@ Public Class ReportTests
               End Sub)
     End Sub
 
-    ' ---- Job 3: scheduled reports, started by the main window's clock ----
+    ' ---- Scheduled reports, started by the main window's clock ----
 
     <Fact>
     Public Sub HourTimer_GlobalReportDueOnToday_MakesLastWeekPdfAndCsvAndLogsTheFailedSend()

@@ -1,4 +1,4 @@
-''' <summary>Issue 5: the settings and statistics screens, local backup and restore, theme and language switching.</summary>
+''' <summary>The settings and statistics screens, local backup and restore, theme and language switching.</summary>
 Public Class SettingsTests
 
     ''' <summary>The demo board, past the licence check (a licence that is not NotRegist).</summary>

@@ -1,4 +1,4 @@
-''' <summary>Issue 2: the start, close and minimise of the main window.</summary>
+''' <summary>The start, close and minimise of the main window.</summary>
 Public Class StartTests
 
     ''' <summary>Starts the main window in the test's data folder and waits for the staff board.</summary>

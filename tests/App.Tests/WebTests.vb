@@ -1,4 +1,4 @@
-''' <summary>Issue 7: the vendor's web service and FTP (data sync, update check, temp clean-up, web backup, messages).</summary>
+''' <summary>The vendor's web service and FTP (data sync, update check, temp clean-up, web backup, messages).</summary>
 Public Class WebTests
 
     ''' <summary>
