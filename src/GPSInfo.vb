@@ -21,85 +21,85 @@ Module GPSInfo
                     ' "address" is a nested JSON object, so its text is parsed again. If the key
                     ' is missing, the lookup throws and the outer handler logs it and returns
                     ' empty.
-                    Dim addrr As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(res("address").ToString())
-                    Dim villagee As String = String.Empty
+                    Dim addressParts As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(res("address").ToString())
+                    Dim town As String = String.Empty
                     ' A missing key throws, and the catch leaves the part empty. The town name is
                     ' taken from "town", then "village", then "city".
                     Try
-                        villagee = addrr("town").ToString()
+                        town = addressParts("town").ToString()
                     Catch ex As Exception
-                        villagee = String.Empty
+                        town = String.Empty
                     End Try
-                    If (villagee = String.Empty) Then
+                    If (town = String.Empty) Then
                         Try
-                            villagee = addrr("village").ToString()
+                            town = addressParts("village").ToString()
                         Catch ex As Exception
-                            villagee = String.Empty
+                            town = String.Empty
                         End Try
                     End If
-                    If (villagee = String.Empty) Then
+                    If (town = String.Empty) Then
                         Try
-                            villagee = addrr("city").ToString()
+                            town = addressParts("city").ToString()
                         Catch ex As Exception
-                            villagee = String.Empty
+                            town = String.Empty
                         End Try
                     End If
-                    Dim buildingg As String = String.Empty
+                    Dim building As String = String.Empty
                     Try
-                        buildingg = addrr("building").ToString()
+                        building = addressParts("building").ToString()
                     Catch ex As Exception
-                        buildingg = String.Empty
+                        building = String.Empty
                     End Try
-                    Dim housee As String = String.Empty
+                    Dim houseNumber As String = String.Empty
                     Try
-                        housee = addrr("house_number").ToString()
+                        houseNumber = addressParts("house_number").ToString()
                     Catch ex As Exception
-                        housee = String.Empty
+                        houseNumber = String.Empty
                     End Try
-                    Dim roadd As String = String.Empty
+                    Dim road As String = String.Empty
                     Try
-                        roadd = addrr("road").ToString()
+                        road = addressParts("road").ToString()
                     Catch ex As Exception
-                        roadd = String.Empty
+                        road = String.Empty
                     End Try
                     ' "suburb" stands in for the road only when there is neither a house number
                     ' nor a road.
-                    If (housee = String.Empty AndAlso roadd = String.Empty) Then
+                    If (houseNumber = String.Empty AndAlso road = String.Empty) Then
                         Try
-                            roadd = addrr("suburb").ToString()
+                            road = addressParts("suburb").ToString()
                         Catch ex As Exception
-                            roadd = String.Empty
+                            road = String.Empty
                         End Try
                     End If
 
-                    Dim postcodee As String = String.Empty
+                    Dim postcode As String = String.Empty
                     Try
-                        postcodee = addrr("postcode").ToString()
+                        postcode = addressParts("postcode").ToString()
                     Catch ex As Exception
-                        postcodee = String.Empty
+                        postcode = String.Empty
                     End Try
 
-                    Dim countryy As String = String.Empty
+                    Dim country As String = String.Empty
                     Try
-                        countryy = addrr("country").ToString()
+                        country = addressParts("country").ToString()
                     Catch ex As Exception
-                        countryy = String.Empty
+                        country = String.Empty
                     End Try
                     ' Without a country the whole result is empty, even if other parts were found.
-                    If (countryy <> String.Empty) Then
+                    If (country <> String.Empty) Then
                         Dim address As String = String.Empty
-                        If (buildingg <> String.Empty) Then
-                            address = address & buildingg & " - "
+                        If (building <> String.Empty) Then
+                            address = address & building & " - "
                         End If
-                        If housee <> String.Empty Then
-                            address = address & housee & " "
+                        If houseNumber <> String.Empty Then
+                            address = address & houseNumber & " "
                         End If
                         ' Empty parts keep their commas, e.g. "Hall - 5 Main St,12345,Town,Land",
                         ' or ",,,Land" with only a country.
-                        address = address & roadd & ","
-                        address = address & postcodee & ","
-                        address = address & villagee & ","
-                        address = address & countryy
+                        address = address & road & ","
+                        address = address & postcode & ","
+                        address = address & town & ","
+                        address = address & country
                         Return address
                     End If
                     Return String.Empty
