@@ -16,8 +16,7 @@ Module GPSInfo
             Using stream As Stream = req.OpenRead(String.Format("https://nominatim.openstreetmap.org/reverse?format=json&lat={1}&lon={0}&zoom=18&addressdetails=1", Lon, Lat))
                 ' OpenStreetMap will return a json formatted string with all information... see to parse this one to get what you want
                 Using sr As StreamReader = New StreamReader(stream)
-                    Dim JsonText As String = sr.ReadToEnd().ToString()
-                    Dim res As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(JsonText)
+                    Dim res As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(sr.ReadToEnd())
                     ' "address" is a nested JSON object, so its text is parsed again. If the key
                     ' is missing, the lookup throws and the outer handler logs it and returns
                     ' empty.
