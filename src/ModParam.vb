@@ -241,7 +241,7 @@ Public Module ModParam
             If Not Params.FirtsRun OrElse File.Exists(Path.Combine(Rep, "Params.xml")) Then
                 Log_Write("Erreur: Chargement XML : " + vbCrLf + ex.Message)
                 FrmDialog.Texte = Lang.Erreur_Parms + vbCrLf + Lang.DataBaseRescu
-                FrmDialog.Type = 0
+                FrmDialog.Type = EcDialog.Question
                 FrmDialog.ShowDialog()
 
                 If FrmDialog.DialogResult = DialogResult.OK Then

@@ -219,7 +219,7 @@ Partial Public Class ParamOther
     ''' </summary>
     Private Sub Button_RestorDemo_Click(sender As Object, e As EventArgs) Handles Button_RestorDemo.Click
         FrmDialog.Texte = Lang.DemoBD
-        FrmDialog.Type = 0
+        FrmDialog.Type = EcDialog.Question
         FrmDialog.ShowDialog()
         If FrmDialog.DialogResult = DialogResult.OK Then
             FrmDialog.Dispose()
