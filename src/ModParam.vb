@@ -90,7 +90,7 @@ Public Module ModParam
         Public Property CP As String = ""
         Public Property Ville As String = ""
 
-        Public Property Duree_Repas As Integer = "30"
+        Public Property Duree_Repas As Integer = 30
         Public Property Email As String = ""
 
         Public Property FirtsRun As Boolean = True
