@@ -537,8 +537,8 @@ Public Module ModPostVersion
                     For intFiles As Integer = 0 To Pieces.Count - 1
                         Dim clsFile As New FileInfo(Pieces(intFiles))
                         strFichier = strFichier & clsFile.Name & "|"
-                        Dim filesUploaded = mFTP.UploadFileAsync(Pieces(intFiles), strRepFTPIDEmail & clsFile.Name, FtpRemoteExists.Overwrite, False, FtpVerify.None)
-                        While Not filesUploaded.IsCompleted
+                        Dim Upload = mFTP.UploadFileAsync(Pieces(intFiles), strRepFTPIDEmail & clsFile.Name, FtpRemoteExists.Overwrite, False, FtpVerify.None)
+                        While Not Upload.IsCompleted
                             Application.DoEvents()
                         End While
                         mFTP.SetFilePermissions(strRepFTPIDEmail & clsFile.Name, 777)
