@@ -600,11 +600,10 @@ Public Module ModPostVersion
     ''' </summary>
     Public Function CheckForInternetConnection() As Boolean
         Dim CheckForInternetConnectionRet As Boolean
-        Dim desc As Integer = InternetConnectionIsConfigured
+        Dim Flags As Integer = InternetConnectionIsConfigured
 
         Try
-            Dim Ret As Integer = InternetGetConnectedState(desc, 0)
-            If Ret = 1 Then
+            If InternetGetConnectedState(Flags, 0) = 1 Then
                 CheckForInternetConnectionRet = True
             Else
                 CheckForInternetConnectionRet = False
