@@ -21,20 +21,20 @@ Public Class FrmDialog
         Label_Texte.Text = Texte
 
         Select Case [Type]
-            Case 1
+            Case EcDialog.Information
                 PictureBox_Icone.Image = SystemIcons.Information.ToBitmap
                 Button_Annuler.Visible = False
-            Case 2
+            Case EcDialog.Erreur
                 PictureBox_Icone.Image = SystemIcons.Error.ToBitmap
                 Button_Annuler.Visible = False
-            Case 3
+            Case EcDialog.Arret
                 PictureBox_Icone.Image = SystemIcons.Hand.ToBitmap
                 Button_Annuler.Visible = False
-            Case 4, 5, 8
+            Case EcDialog.RedemarrerTemp, EcDialog.ValiderTemp, EcDialog.FermerTemp
                 ' Redémarrer, Valider, Fermer : OK à la fin du délai.
                 PictureBox_Icone.Image = SystemIcons.Warning.ToBitmap
                 ResultatTemp = DialogResult.OK
-            Case 6
+            Case EcDialog.AnnulerTemp
                 ' Annuler : Cancel à la fin du délai.
                 PictureBox_Icone.Image = SystemIcons.Warning.ToBitmap
                 ResultatTemp = DialogResult.Cancel

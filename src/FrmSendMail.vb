@@ -41,7 +41,7 @@ Public Class FrmSendMail
         Cursor = Cursors.WaitCursor
         Dim Envoye As Boolean = ModPostVersion.SendEmail("Pointeuse", MailFrom, MailTo, Objet, If(MessageHTML <> String.Empty, MessageHTML, Message), PiecesTo)
         Cursor = Cursors.Default
-        FrmDialog.Type = If(Envoye, 1, 2)
+        FrmDialog.Type = If(Envoye, EcDialog.Information, EcDialog.Erreur)
         FrmDialog.Texte = If(Envoye, "E-mail envoyé.", "L'e-mail n'a pas pu être envoyé.")
         FrmDialog.ShowDialog()
         FrmDialog.Dispose()
