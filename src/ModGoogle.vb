@@ -46,22 +46,22 @@ Public Module ModGoogle
             Dim description As String = ""
             Dim colorId As Integer = 0
             Select Case Type
-                Case 1
+                Case EcStatut.Travail
                     description = Lang.Work
                     colorId = 2
-                Case 2
+                Case EcStatut.Pause
                     description = Lang.Pause
                     colorId = 6
-                Case 4
+                Case EcStatut.Absence
                     description = Lang.Absence
                     colorId = 4
-                Case 6
+                Case EcStatut.Congé
                     description = Lang.Conge
                     colorId = 4
-                Case 5
+                Case EcStatut.Maladie
                     description = Lang.Maladie
                     colorId = 4
-                Case 3
+                Case EcStatut.Repas
                     description = Lang.Repas
                     colorId = 1
             End Select
