@@ -21,7 +21,7 @@ Namespace BelbeFen
             Button_Travail.Text = Lang.Debut_Travail
             Button_Pause.Text = Lang.Debut_Pause
             Button_Repas.Text = Lang.Repas
-            Button_Arret.Text = If(Type = 2, "Fin pause", "Fin travail")
+            Button_Arret.Text = If(Type = EcStatut.Pause, "Fin pause", "Fin travail")
             Button_Retour.Text = "Retour"
 
             Button_Travail.BackColor = ColorPointageWork
@@ -38,12 +38,12 @@ Namespace BelbeFen
                 Travail = Not CadreStatut
                 Pause = False
                 Arret = Type <> 0
-                RepasOK = Not Repas AndAlso Type <> 2
+                RepasOK = Not Repas AndAlso Type <> EcStatut.Pause
             Else
                 Travail = Type = 0
-                Pause = Type = 1
-                Arret = Type = 1 OrElse Type = 2
-                RepasOK = Not Repas AndAlso Type = 1
+                Pause = Type = EcStatut.Travail
+                Arret = Type = EcStatut.Travail OrElse Type = EcStatut.Pause
+                RepasOK = Not Repas AndAlso Type = EcStatut.Travail
             End If
             Button_Travail.Visible = Travail
             Button_Pause.Visible = Pause
