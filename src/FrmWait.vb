@@ -16,7 +16,7 @@ Public Class FrmWait
     End Sub
 
     Private Sub AfficheHeure()
-        If Params.H24 = True Then
+        If Params.H24 Then
             Label_Heure.Text = Format(Now, "HH:mm") & vbCrLf & Format(Now, "dd MMMM yyyy")
         Else
             Label_Heure.Text = Format(Now, "hh:mm tt") & vbCrLf & Format(Now, "dd MMMM yyyy")
