@@ -100,7 +100,7 @@ Module ModPDF
                         ColWith(4) = 60
                         ColWith(5) = 250
 
-                        'Type 0=Text;1=Text+2Espace;2=Grop-Text;3=Grop-Text+2Espace
+                        'Type 0=Text;1=Text+2Espace;2=Crop-Text;3=Crop-Text+2Espace
                         ColType(0) = 0
                         ColType(1) = 0
                         ColType(2) = 0
@@ -219,9 +219,9 @@ Module ModPDF
                                         Case 1
                                             L_Gfx.DrawString(" " & LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                         Case 2
-                                            L_Gfx.DrawString(GropString(LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(k), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                            L_Gfx.DrawString(CropString(LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(k), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                         Case 3
-                                            L_Gfx.DrawString(GropString(" " & LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(k), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                            L_Gfx.DrawString(CropString(" " & LigneIn(k), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(k), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                     End Select
                                 Next
 
@@ -409,9 +409,9 @@ Module ModPDF
                                 Case 1
                                     L_Gfx.DrawString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                 Case 2
-                                    L_Gfx.DrawString(GropString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                    L_Gfx.DrawString(CropString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                 Case 3
-                                    L_Gfx.DrawString(GropString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                    L_Gfx.DrawString(CropString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                             End Select
                         Next
                         L_PosY += 15
@@ -595,7 +595,7 @@ Module ModPDF
                 ColWith(4) = 60
                 ColWith(5) = 250
 
-                'Type 0=Text;1=Text+2Espace;2=Grop-Text;3=Grop-Text+2Espace
+                'Type 0=Text;1=Text+2Espace;2=Crop-Text;3=Crop-Text+2Espace
                 ColType(0) = 0
                 ColType(1) = 0
                 ColType(2) = 0
@@ -718,9 +718,9 @@ Module ModPDF
                                             Case 1
                                                 L_Gfx.DrawString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                             Case 2
-                                                L_Gfx.DrawString(GropString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                                L_Gfx.DrawString(CropString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                             Case 3
-                                                L_Gfx.DrawString(GropString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                                L_Gfx.DrawString(CropString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                         End Select
                                     Next
                                     L_PosY += 15
@@ -880,9 +880,9 @@ Module ModPDF
                         Case 1
                             L_Gfx.DrawString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                         Case 2
-                            L_Gfx.DrawString(GropString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                            L_Gfx.DrawString(CropString(LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                         Case 3
-                            L_Gfx.DrawString(GropString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                            L_Gfx.DrawString(CropString(" " & LigneTotal(i), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWithTotal(i), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                     End Select
                 Next
                 L_PosY += 15
@@ -1280,9 +1280,9 @@ Module ModPDF
                                             Case 1
                                                 L_Gfx.DrawString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                             Case 2
-                                                L_Gfx.DrawString(GropString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                                L_Gfx.DrawString(CropString(Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                                             Case 3
-                                                L_Gfx.DrawString(GropString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                                L_Gfx.DrawString(CropString(" " & Ligne(j), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                                         End Select
                                     Next
                                     L_PosY += 15
@@ -1620,7 +1620,7 @@ Module ModPDF
     ''' <summary>
     ''' Returns Texte unchanged if it fits within TWith in TFont. Otherwise it shortens the text.
     ''' </summary>
-    Private Function GropString(Texte As String, TFont As XFont, TWith As Integer, GFX As XGraphics) As String
+    Private Function CropString(Texte As String, TFont As XFont, TWith As Integer, GFX As XGraphics) As String
         Dim TSize As XSize = GFX.MeasureString(Texte, TFont)
 
         If TSize.Width > TWith Then
@@ -1673,7 +1673,7 @@ Module ModPDF
                 ColWith(1) = 80
                 ColWith(2) = 90
 
-                'Type 0=Text;1=Text+2Espace;2=Grop-Text;3=Grop-Text+2Espace
+                'Type 0=Text;1=Text+2Espace;2=Crop-Text;3=Crop-Text+2Espace
                 ColType(0) = 3
                 ColType(1) = 2
                 ColType(2) = 2
@@ -1734,9 +1734,9 @@ Module ModPDF
                             Case 1
                                 L_Gfx.DrawString(" " & listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                             Case 2
-                                L_Gfx.DrawString(GropString(listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
+                                L_Gfx.DrawString(CropString(listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.Center)
                             Case 3
-                                L_Gfx.DrawString(GropString(" " & listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
+                                L_Gfx.DrawString(CropString(" " & listV.Items(i).SubItems(j).Text, New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), ColWith(j), L_Gfx), New XFont(FontName, L_PosFontSize, XFontStyleEx.Regular), L_ColorR, New XRect(L_PosX + L_PosXChange, L_PosY, L_PosWith, 15), XStringFormats.CenterLeft)
                         End Select
                     Next
                     L_PosY += 15
@@ -1929,8 +1929,8 @@ Module ModPDF
                     ' its right in boxes 210 wide (x + 70 to x + 280), 30 high each.
                     L_Gfx.DrawImage(imgBody, X, Y, 70, 70)
 
-                    L_Gfx.DrawString(GropString(Utilisateurs(i), New XFont(FontName, L_FontSize, XFontStyleEx.Bold), 280, L_Gfx), New XFont(FontName, L_FontSize, XFontStyleEx.Bold), XBrushes.Black, New XRect(X + 70, Y, 210, 30), XStringFormats.Center)
-                    L_Gfx.DrawString(GropString(Utilisateurs(i + 3), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), 280, L_Gfx), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), XBrushes.Black, New XRect(X + 70, Y + 30, 210, 30), XStringFormats.Center)
+                    L_Gfx.DrawString(CropString(Utilisateurs(i), New XFont(FontName, L_FontSize, XFontStyleEx.Bold), 280, L_Gfx), New XFont(FontName, L_FontSize, XFontStyleEx.Bold), XBrushes.Black, New XRect(X + 70, Y, 210, 30), XStringFormats.Center)
+                    L_Gfx.DrawString(CropString(Utilisateurs(i + 3), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), 280, L_Gfx), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), XBrushes.Black, New XRect(X + 70, Y + 30, 210, 30), XStringFormats.Center)
 
 
                     ' With barcodes on, the lower part of the card holds the barcode, 260 by 70
@@ -1948,7 +1948,7 @@ Module ModPDF
                             L_Gfx.DrawImage(imgQrCode, X + 10, Y + 70 + 2, 260, 70)
                         End If
                     Else
-                        L_Gfx.DrawString(GropString(Params.Company, New XFont(FontName, L_FontSize, XFontStyleEx.Regular), 280, L_Gfx), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), XBrushes.Black, New XRect(X, Y + 70 + 30, 280, 30), XStringFormats.Center)
+                        L_Gfx.DrawString(CropString(Params.Company, New XFont(FontName, L_FontSize, XFontStyleEx.Regular), 280, L_Gfx), New XFont(FontName, L_FontSize - 4, XFontStyleEx.Regular), XBrushes.Black, New XRect(X, Y + 70 + 30, 280, 30), XStringFormats.Center)
                     End If
 
                     ' The credit line sits 2 units above the card's bottom edge in size 4.
