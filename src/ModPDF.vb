@@ -1804,7 +1804,7 @@ Module ModPDF
                 ' afterwards either way.
                 If Params.Email <> String.Empty Then
                     FrmDialog.Texte = Lang.DoYouWantSendMail
-                    FrmDialog.Type = 0
+                    FrmDialog.Type = EcDialog.Question
                     FrmDialog.ShowDialog()
                     If FrmDialog.DialogResult = Windows.Forms.DialogResult.OK Then
                         ' FrmDialog is the VB default instance. After Dispose, the next reference
@@ -1845,7 +1845,7 @@ Module ModPDF
                             FrmSendMail.ShowDialog()
                             FrmSendMail.Dispose()
                         Else
-                            FrmDialog.Type = 2
+                            FrmDialog.Type = EcDialog.Erreur
                             FrmDialog.Texte = Lang.NoInternet
                             FrmDialog.ShowDialog()
                             FrmDialog.Dispose()
@@ -1864,7 +1864,7 @@ Module ModPDF
 
         Catch ex As Exception
             FrmDialog.Texte = ex.Message
-            FrmDialog.Type = 2
+            FrmDialog.Type = EcDialog.Erreur
             FrmDialog.ShowDialog()
             FrmDialog.Dispose()
         End Try
@@ -1980,7 +1980,7 @@ Module ModPDF
 
                 If Params.Email <> String.Empty Then
                     FrmDialog.Texte = Lang.DoYouWantSendMail
-                    FrmDialog.Type = 0
+                    FrmDialog.Type = EcDialog.Question
                     FrmDialog.ShowDialog()
                     If FrmDialog.DialogResult = Windows.Forms.DialogResult.OK Then
                         FrmDialog.Dispose()
@@ -2011,7 +2011,7 @@ Module ModPDF
                             FrmSendMail.ShowDialog()
                             FrmSendMail.Dispose()
                         Else
-                            FrmDialog.Type = 2
+                            FrmDialog.Type = EcDialog.Erreur
                             FrmDialog.Texte = Lang.NoInternet
                             FrmDialog.ShowDialog()
                             FrmDialog.Dispose()
@@ -2028,7 +2028,7 @@ Module ModPDF
 
         Catch ex As Exception
             FrmDialog.Texte = ex.Message
-            FrmDialog.Type = 2
+            FrmDialog.Type = EcDialog.Erreur
             FrmDialog.ShowDialog()
             FrmDialog.Dispose()
         End Try
