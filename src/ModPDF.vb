@@ -163,28 +163,28 @@ Module ModPDF
                                 ' TotalGlobal(n - 1). Codes outside 1 to 8 are listed as "???" and
                                 ' counted in no total.
                                 Select Case CInt(DonIn(3))
-                                    Case 1
+                                    Case EcStatut.Travail
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(0) += DonIn(5)
-                                    Case 2
+                                    Case EcStatut.Pause
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(1) += DonIn(5)
-                                    Case 3
+                                    Case EcStatut.Repas
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(2) += DonIn(5)
-                                    Case 4
+                                    Case EcStatut.Absence
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(3) += DonIn(5)
-                                    Case 5
+                                    Case EcStatut.Maladie
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(4) += DonIn(5)
-                                    Case 6
+                                    Case EcStatut.Congé
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(5) += DonIn(5)
-                                    Case 7
+                                    Case EcStatut.Recup
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(6) += DonIn(5)
-                                    Case 8
+                                    Case EcStatut.RTT
                                         LigneIn(3) = DonIn(4)
                                         TotalGlobal(7) += DonIn(5)
                                     Case Else
