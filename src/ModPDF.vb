@@ -82,8 +82,7 @@ Module ModPDF
 
                     ' Each period is queried separately, so a record is counted in the one period
                     ' that contains its start.
-                    Dim PointageBase As String = Return_Base(NumberOfWeek(j), NumberOfWeekFin(j), User)
-                    Dim Data() As String = Split(PointageBase, "§")
+                    Dim Data() As String = Split(Return_Base(NumberOfWeek(j), NumberOfWeekFin(j), User), "§")
                     Dim TitreDetail As String = Lang.PointageFrom & " " & NumberOfWeek(j).ToShortDateString & " " & Lang.PointageTo & " " & NumberOfWeekFin(j).ToShortDateString
                     ' Split always returns at least one element, so Data(0) is empty exactly when
                     ' the query found no records. In that case nothing is drawn for this period.
@@ -1629,8 +1628,7 @@ Module ModPDF
             ' too. The loop therefore always sets PosLetter before it ends, at the latest at
             ' Len(Texte).
             For I As Integer = 1 To Len(Texte)
-                Dim TStr As String = Texte.Substring(0, I)
-                TSize = GFX.MeasureString(TStr & "...", TFont)
+                TSize = GFX.MeasureString(Texte.Substring(0, I) & "...", TFont)
                 If TSize.Width > TWith Then
                     PosLetter = I
                     Exit For
