@@ -405,9 +405,9 @@ Public Module ModSQLite
 									' DBNull becomes an empty field so that positions stay
 									' aligned. A value that itself contains ';' shifts every field
 									' after it.
-									Dim Valeur4 As Object = reader(Liste(I))
-									If Valeur4 IsNot DBNull.Value Then
-										RetStr &= Valeur4.ToString.Trim & ";"
+									Dim ValeurChamp As Object = reader(Liste(I))
+									If ValeurChamp IsNot DBNull.Value Then
+										RetStr &= ValeurChamp.ToString.Trim & ";"
 									Else
 										RetStr &= String.Empty & ";"
 									End If
