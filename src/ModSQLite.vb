@@ -687,8 +687,8 @@ Public Module ModSQLite
 	''' <param name="Name_Table">Nom de la Table</param>
 	''' <param name="Champ01">Champ</param>
 	''' <param name="Value01">Valeur</param>
-	''' <param name="T01">Condition Where ou "*" pour Toutes les Lignes</param>
-	Sub UpdateRecordWhere(Name_Table As String, Champ01 As String, Value01 As String, T01 As String, Optional Champ02 As String = "", Optional Value02 As String = "", Optional Champ03 As String = "", Optional Value03 As String = "", Optional Champ04 As String = "", Optional Value04 As String = "", Optional Champ05 As String = "", Optional Value05 As String = "", Optional Champ06 As String = "", Optional Value06 As String = "", Optional Champ07 As String = "", Optional Value07 As String = "", Optional Champ08 As String = "", Optional Value08 As String = "", Optional Champ09 As String = "", Optional Value09 As String = "", Optional Champ10 As String = "", Optional Value10 As String = "", Optional Champ11 As String = "", Optional Value11 As String = "", Optional Champ12 As String = "", Optional Value12 As String = "", Optional Champ13 As String = "", Optional Value13 As String = "", Optional Champ14 As String = "", Optional Value14 As String = "", Optional Champ15 As String = "", Optional Value15 As String = "", Optional Champ16 As String = "", Optional Value16 As String = "", Optional Champ17 As String = "", Optional Value17 As String = "", Optional Champ18 As String = "", Optional Value18 As String = "", Optional Champ19 As String = "", Optional Value19 As String = "", Optional Champ20 As String = "", Optional Value20 As String = "")
+	''' <param name="Condition_Where">Condition Where ou "*" pour Toutes les Lignes</param>
+	Sub UpdateRecordWhere(Name_Table As String, Champ01 As String, Value01 As String, Condition_Where As String, Optional Champ02 As String = "", Optional Value02 As String = "", Optional Champ03 As String = "", Optional Value03 As String = "", Optional Champ04 As String = "", Optional Value04 As String = "", Optional Champ05 As String = "", Optional Value05 As String = "", Optional Champ06 As String = "", Optional Value06 As String = "", Optional Champ07 As String = "", Optional Value07 As String = "", Optional Champ08 As String = "", Optional Value08 As String = "", Optional Champ09 As String = "", Optional Value09 As String = "", Optional Champ10 As String = "", Optional Value10 As String = "", Optional Champ11 As String = "", Optional Value11 As String = "", Optional Champ12 As String = "", Optional Value12 As String = "", Optional Champ13 As String = "", Optional Value13 As String = "", Optional Champ14 As String = "", Optional Value14 As String = "", Optional Champ15 As String = "", Optional Value15 As String = "", Optional Champ16 As String = "", Optional Value16 As String = "", Optional Champ17 As String = "", Optional Value17 As String = "", Optional Champ18 As String = "", Optional Value18 As String = "", Optional Champ19 As String = "", Optional Value19 As String = "", Optional Champ20 As String = "", Optional Value20 As String = "")
 		Try
 			Dim SQL As String = "UPDATE " & Name_Table & " SET "
 			SQL &= Champ01 & "=@V01"
@@ -749,10 +749,10 @@ Public Module ModSQLite
 			If Champ20 IsNot String.Empty Then
 				SQL &= "," & Champ20 & "=@V20"
 			End If
-			' T01 is raw condition text and is not parameterised. "*" leaves out the WHERE and
+			' Condition_Where is raw condition text and is not parameterised. "*" leaves out the WHERE and
 			' updates every row.
-			If T01 <> "*" Then
-				SQL &= " WHERE " & T01 & " "
+			If Condition_Where <> "*" Then
+				SQL &= " WHERE " & Condition_Where & " "
 			End If
 
 			Using connexion As New SQLite.SQLiteConnection
