@@ -43,47 +43,47 @@ Module ModPDF
                 L_PosX = 400
                 L_Gfx.DrawString(Lang.DateName & " : " & Now.ToLongDateString, New XFont(FontName, 10, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
 
-                Dim NumberOfWeek() As DateTime
-                Dim NumberOfWeekFin() As DateTime
+                Dim DebutPeriode() As DateTime
+                Dim FinPeriode() As DateTime
                 If TypeTime = 0 Then
                     ' ReDim takes an upper bound, so there are Ceiling(days / 7) + 1 weeks. A
                     ' 14-day span gives bound 2 and three weeks, and so does a 10-day span (10 / 7
                     ' = 1.43, rounded up to 2). A trailing week that holds no records is skipped
                     ' by the Data(0) test below.
-                    ReDim NumberOfWeek(Math.Ceiling(DateDiff(DateInterval.Day, Date_Debut, Date_Fin) / 7))
-                    ReDim NumberOfWeekFin(Math.Ceiling(DateDiff(DateInterval.Day, Date_Debut, Date_Fin) / 7))
-                    For i As Integer = 0 To NumberOfWeek.Count - 1
+                    ReDim DebutPeriode(Math.Ceiling(DateDiff(DateInterval.Day, Date_Debut, Date_Fin) / 7))
+                    ReDim FinPeriode(Math.Ceiling(DateDiff(DateInterval.Day, Date_Debut, Date_Fin) / 7))
+                    For i As Integer = 0 To DebutPeriode.Count - 1
                         ' Goes back (DayOfWeek + 6) Mod 7 days, DayOfWeek counting Sunday as 0. For a
                         ' Wednesday (3) that is 2 days back to Monday. Week i then starts i * 7
                         ' days later.
-                        NumberOfWeek(i) = Date_Debut.AddDays(-((Date_Debut.DayOfWeek + 6) Mod 7)).AddHours(-Date_Debut.Hour).AddMinutes(-Date_Debut.Minute).AddDays(i * 7)
+                        DebutPeriode(i) = Date_Debut.AddDays(-((Date_Debut.DayOfWeek + 6) Mod 7)).AddHours(-Date_Debut.Hour).AddMinutes(-Date_Debut.Minute).AddDays(i * 7)
                         ' AddHours(23 - Hour) and AddMinutes(59 - Minute) lift the time to 23:59
                         ' on the sixth day after the week start, so a week starting Monday 00:00
                         ' ends Sunday 23:59. Seconds are carried over from the start value.
-                        NumberOfWeekFin(i) = NumberOfWeek(i).AddDays(6).AddHours(23 - NumberOfWeek(i).Hour).AddMinutes(59 - NumberOfWeek(i).Minute)
+                        FinPeriode(i) = DebutPeriode(i).AddDays(6).AddHours(23 - DebutPeriode(i).Hour).AddMinutes(59 - DebutPeriode(i).Minute)
                     Next
                 Else
                     ' DateDiff by month counts calendar-month boundaries crossed, not elapsed
                     ' months, and it is used as an upper bound. From the 15th of one month to the
                     ' 2nd of the month two later gives 2, which means three months, each taken
                     ' whole.
-                    ReDim NumberOfWeek(DateDiff(DateInterval.Month, Date_Debut, Date_Fin))
-                    ReDim NumberOfWeekFin(DateDiff(DateInterval.Month, Date_Debut, Date_Fin))
-                    For i As Integer = 0 To NumberOfWeek.Count - 1
+                    ReDim DebutPeriode(DateDiff(DateInterval.Month, Date_Debut, Date_Fin))
+                    ReDim FinPeriode(DateDiff(DateInterval.Month, Date_Debut, Date_Fin))
+                    For i As Integer = 0 To DebutPeriode.Count - 1
                         ' Each month runs from the 1st at 00:00:00 to its last day at 23:59:59.
                         ' DaysInMonth gives 28 or 29 for February, depending on the year.
-                        NumberOfWeek(i) = New Date(Date_Debut.AddMonths(i).Year, Date_Debut.AddMonths(i).Month, 1, 0, 0, 0)
-                        NumberOfWeekFin(i) = New Date(NumberOfWeek(i).Year, NumberOfWeek(i).Month, Date.DaysInMonth(NumberOfWeek(i).Year, NumberOfWeek(i).Month), 23, 59, 59)
+                        DebutPeriode(i) = New Date(Date_Debut.AddMonths(i).Year, Date_Debut.AddMonths(i).Month, 1, 0, 0, 0)
+                        FinPeriode(i) = New Date(DebutPeriode(i).Year, DebutPeriode(i).Month, Date.DaysInMonth(DebutPeriode(i).Year, DebutPeriode(i).Month), 23, 59, 59)
                     Next
                 End If
 
 
-                For j As Integer = 0 To NumberOfWeek.Count - 1
+                For j As Integer = 0 To DebutPeriode.Count - 1
 
                     ' Each period is queried separately, so a record is counted in the one period
                     ' that contains its start.
-                    Dim Data() As String = Split(Return_Base(NumberOfWeek(j), NumberOfWeekFin(j), User), "§")
-                    Dim TitreDetail As String = Lang.PointageFrom & " " & NumberOfWeek(j).ToShortDateString & " " & Lang.PointageTo & " " & NumberOfWeekFin(j).ToShortDateString
+                    Dim Data() As String = Split(Return_Base(DebutPeriode(j), FinPeriode(j), User), "§")
+                    Dim TitreDetail As String = Lang.PointageFrom & " " & DebutPeriode(j).ToShortDateString & " " & Lang.PointageTo & " " & FinPeriode(j).ToShortDateString
                     ' Split always returns at least one element, so Data(0) is empty exactly when
                     ' the query found no records. In that case nothing is drawn for this period.
                     If Data(0) <> String.Empty Then
@@ -465,7 +465,7 @@ Module ModPDF
 
                         L_PosY += 20
                         L_Gfx.DrawString(Lang.DocMadeBy & " " & Lang.TitreSoftware & " (c) " & Now.Year, New XFont(FontName, 6, XFontStyleEx.Regular), XBrushes.Black, L_PosX, L_PosY)
-                        If j <> NumberOfWeek.Count - 1 Then
+                        If j <> DebutPeriode.Count - 1 Then
                             L_PosY = 15
                             L_Page = L_Doc.AddPage()
                             L_Gfx = XGraphics.FromPdfPage(L_Page)
