@@ -1886,14 +1886,14 @@ Module ModPDF
                 ' Service, Barcode. This is why the loop uses Step 5 and the offsets i + 1 to i +
                 ' 4.
                 Dim Utilisateurs() As String = Split(SelectRecord("Personnels", "Statuts", "99", "<>", "Name;Sex;Images;Service;Barcode", "*", "", "", "=", "", "", "", "", ""), ";")
-                Dim ColMax As Integer = 5
-                Dim LigWith As Integer = 0
+                Dim MaxLigne As Integer = 5
+                Dim IdxLigne As Integer = 0
                 Dim ChgColum As Boolean = True
                 For i As Integer = 0 To Utilisateurs.Count - 1 Step 5
                     Dim X As Integer
                     ' Rows are 155 apart for cards 150 high, so rows start at 15, 170, 325, 480
                     ' and 635, and the fifth card ends at 785.
-                    Dim Y As Integer = LigWith * 155 + 15
+                    Dim Y As Integer = IdxLigne * 155 + 15
                     ' ChgColum alternates left cards (x 15) and right cards (x 300). A left card
                     ' ends at 295, leaving a 5-unit gap.
                     If ChgColum Then
@@ -1954,11 +1954,11 @@ Module ModPDF
 
                     ' The row advances only after a right-hand card, when ChgColum has flipped
                     ' back to True.
-                    If ChgColum Then LigWith += 1
+                    If ChgColum Then IdxLigne += 1
                     ' After five rows, or ten cards, the following cards go to a new page starting
                     ' again at the top.
-                    If LigWith >= ColMax Then
-                        LigWith = 0
+                    If IdxLigne >= MaxLigne Then
+                        IdxLigne = 0
                         Dim PageNext As PdfPage = L_Doc.AddPage()
                         PageNext.Orientation = PageOrientation.Portrait
                         L_Gfx = XGraphics.FromPdfPage(PageNext)
