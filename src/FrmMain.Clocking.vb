@@ -476,7 +476,7 @@ Partial Public Class FrmMain
 
     Private ZkFinger As New AxZKFPEngX
 
-    Private ZkMenoire As Double
+    Private ZkMenoire As Integer
 
     Public Sub Initscanner()
 
@@ -511,7 +511,7 @@ Partial Public Class FrmMain
     Private Sub Init_Personnel_Fingerprint()
 
         ' The templates are loaded into a new cache, in place of the one freed.
-        ZkFinger.FreeFPCacheDB(CInt(ZkMenoire))
+        ZkFinger.FreeFPCacheDB(ZkMenoire)
         ZkMenoire = ZkFinger.CreateFPCacheDB
 
         Using Rs As SQLiteConnection = New SQLiteConnection()
@@ -530,7 +530,7 @@ Partial Public Class FrmMain
 
                         If RD.HasRows = True Then
                             If RD("Fingerprint") IsNot DBNull.Value Then
-                                ZkFinger.AddRegTemplateStrToFPCacheDBEx(CInt(ZkMenoire), CInt(RD("ID").ToString), RD("Fingerprint").ToString, RD("Fingerprint").ToString)
+                                ZkFinger.AddRegTemplateStrToFPCacheDBEx(ZkMenoire, CInt(RD("ID").ToString), RD("Fingerprint").ToString, RD("Fingerprint").ToString)
                             End If
                         End If
 

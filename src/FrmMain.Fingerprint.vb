@@ -12,7 +12,7 @@ Partial Public Class FrmMain
         Dim ret As Integer = 1
         ' ret is the staff ID matched in the fingerprint cache and is used as the Personnels key
         ' below; -1 means no match.
-        ret = ZkFinger.IdentificationInFPCacheDB(CInt(ZkMenoire), e.aTemplate, score, ID)
+        ret = ZkFinger.IdentificationInFPCacheDB(ZkMenoire, e.aTemplate, score, ID)
 
         If ret <> -1 Then
             ZkFinger.ControlSensor(11, 1)
