@@ -64,7 +64,7 @@ Partial Public Class FrmMain
                             ' value stores an empty Designation.
                             Select Case Params.ActiveComment
                                 Case 1 'Optionnel
-                                    FrmDialog.Type = 0
+                                    FrmDialog.Type = EcDialog.Question
                                     FrmDialog.Texte = Lang.CommentQuestion
                                     FrmDialog.ShowDialog()
                                     If FrmDialog.DialogResult = DialogResult.OK Then
@@ -93,14 +93,14 @@ Partial Public Class FrmMain
                                             DesignationTxt = FrmClavierTexte.TexteClav
                                         Else
                                             FrmClavierTexte.Dispose()
-                                            FrmDialog.Type = 2
+                                            FrmDialog.Type = EcDialog.Erreur
                                             FrmDialog.Texte = Lang.CommentQuestionRequis
                                             FrmDialog.ShowDialog()
                                             FrmDialog.Dispose()
                                         End If
                                         If FrmClavierTexte.DialogResult = DialogResult.Cancel Then
                                             FrmClavierTexte.Dispose()
-                                            FrmDialog.Type = 2
+                                            FrmDialog.Type = EcDialog.Erreur
                                             FrmDialog.Texte = Lang.CommentQuestionRequis
                                             FrmDialog.ShowDialog()
                                             FrmDialog.Dispose()
@@ -130,7 +130,7 @@ Partial Public Class FrmMain
 
                     ' While on break, a scan records nothing and only shows the warning.
                     FrmDialog.Texte = Lang.WarningBreakBarcode
-                    FrmDialog.Type = 2
+                    FrmDialog.Type = EcDialog.Erreur
                     FrmDialog.ShowDialog()
                     FrmDialog.Dispose()
 
@@ -461,7 +461,7 @@ Partial Public Class FrmMain
             Log_Write("No good Version Network...")
             FrmSplashScreen.Fermeture()
             FrmDialog.Texte = "Pointeuse " & Lang.NetworkNoGoodVersion
-            FrmDialog.Type = 8
+            FrmDialog.Type = EcDialog.FermerTemp
             FrmDialog.ShowDialog()
             FrmDialog.Dispose()
         End If
@@ -499,7 +499,7 @@ Partial Public Class FrmMain
                 ' Old data in the Documents folder is offered once; RecupStore is set whatever the answer.
                 If IO.File.Exists(IO.Path.Combine(OldData, "Base.db3")) = True AndAlso Params.RecupStore = False Then
                     FrmDialog.Texte = Lang.RecupStore
-                    FrmDialog.Type = 5
+                    FrmDialog.Type = EcDialog.ValiderTemp
                     FrmDialog.ShowDialog()
                     If FrmDialog.DialogResult = DialogResult.OK Then
                         FrmDialog.Dispose()
@@ -510,7 +510,7 @@ Partial Public Class FrmMain
                             My.Computer.FileSystem.CopyDirectory(IO.Path.Combine(OldData, "PDF"), IO.Path.Combine(AppPath, "PDF"), True)
                             Application.DoEvents()
                         Catch ex As Exception
-                            FrmDialog.Type = 2
+                            FrmDialog.Type = EcDialog.Erreur
                             FrmDialog.Texte = Lang.WarningRestore & vbCrLf & Lang.Contact_Tech
                             FrmDialog.ShowDialog()
                             FrmDialog.Dispose()
@@ -538,7 +538,7 @@ Partial Public Class FrmMain
                 ' creates an empty one.
                 If NoRestore Then
                     FrmDialog.Texte = Lang.DemoBD
-                    FrmDialog.Type = 5
+                    FrmDialog.Type = EcDialog.ValiderTemp
                     FrmDialog.ShowDialog()
                     If FrmDialog.DialogResult = DialogResult.OK Then
                         My.Computer.FileSystem.CopyFile(IO.Path.Combine(Application.StartupPath, "Other", "Base.db3"), IO.Path.Combine(AppPath, "Base.db3"), True)
@@ -551,7 +551,7 @@ Partial Public Class FrmMain
             Else
                 ' Not a first run: a missing database is an error and a local backup is offered.
                 FrmDialog.Texte = Lang.Erreur_DataBase & vbCrLf & Lang.DataBaseRescu
-                FrmDialog.Type = 0
+                FrmDialog.Type = EcDialog.Question
                 FrmDialog.ShowDialog()
                 If FrmDialog.DialogResult = DialogResult.OK Then
                     FrmDialog.Dispose()

@@ -24,7 +24,7 @@ Partial Public Class FrmMain
 
 
         If NotRegist = True Then
-            FrmDialog.Type = 1
+            FrmDialog.Type = EcDialog.Information
             FrmDialog.Texte = Lang.Registration1
             FrmDialog.ShowDialog()
             FrmDialog.Dispose()
@@ -36,7 +36,7 @@ Partial Public Class FrmMain
         Dim Bouton As BPointage = CType(sender, BPointage)
 
         If Bouton.StatutWeb > 0 AndAlso Params.ActiveWebPointUser = False Then
-            FrmDialog.Type = 1
+            FrmDialog.Type = EcDialog.Information
             FrmDialog.Texte = Lang.NoPointageWeb
             FrmDialog.ShowDialog()
             FrmDialog.Dispose()
@@ -138,7 +138,7 @@ Partial Public Class FrmMain
 
                             Select Case Params.ActiveComment
                                 Case 1
-                                    FrmDialog.Type = 0
+                                    FrmDialog.Type = EcDialog.Question
                                     FrmDialog.Texte = Lang.CommentQuestion
                                     FrmDialog.ShowDialog()
 
@@ -168,7 +168,7 @@ Partial Public Class FrmMain
                                             Commentaire = FrmClavierTexte.TexteClav
                                         Else
                                             FrmClavierTexte.Dispose()
-                                            FrmDialog.Type = 2
+                                            FrmDialog.Type = EcDialog.Erreur
                                             FrmDialog.Texte = Lang.CommentQuestionRequis
                                             FrmDialog.ShowDialog()
                                             FrmDialog.Dispose()
@@ -180,7 +180,7 @@ Partial Public Class FrmMain
                                         End If
 
                                         FrmClavierTexte.Dispose()
-                                        FrmDialog.Type = 2
+                                        FrmDialog.Type = EcDialog.Erreur
                                         FrmDialog.Texte = Lang.CommentQuestionRequis
                                         FrmDialog.ShowDialog()
                                         FrmDialog.Dispose()
@@ -206,7 +206,7 @@ Partial Public Class FrmMain
 
                     Else
 
-                        FrmDialog.Type = 2
+                        FrmDialog.Type = EcDialog.Erreur
                         FrmDialog.Texte = Lang.Erreur_Pointage & vbCrLf & Name_User & vbCrLf & vbCrLf & Lang.Contact_Tech
                         FrmDialog.ShowDialog()
                         FrmDialog.Dispose()
@@ -494,7 +494,7 @@ Partial Public Class FrmMain
                 ZkFinger.BeginCapture()
             Else
                 ZkFinger.EndEngine()
-                FrmDialog.Type = 2
+                FrmDialog.Type = EcDialog.Erreur
                 FrmDialog.Texte = Lang.WarningFingerprintReader
                 FrmDialog.ShowDialog()
                 FrmDialog.Dispose()

@@ -20,7 +20,7 @@ Partial Public Class FrmMain
             UseLogiciel = Now
 
             If NotRegist = True Then
-                FrmDialog.Type = 1
+                FrmDialog.Type = EcDialog.Information
                 FrmDialog.Texte = Lang.Registration1
                 FrmDialog.ShowDialog()
                 FrmDialog.Dispose()
@@ -55,7 +55,7 @@ Partial Public Class FrmMain
             ' written.
             If U(9) = "True" Then
                 If Params.ActiveWebPointUser = False Then
-                    FrmDialog.Type = 1
+                    FrmDialog.Type = EcDialog.Information
                     FrmDialog.Texte = Lang.NoPointageWeb
                     FrmDialog.ShowDialog()
                     FrmDialog.Dispose()
@@ -102,7 +102,7 @@ Partial Public Class FrmMain
                             ' text. With any other value no comment is stored.
                             Select Case Params.ActiveComment
                                 Case 1
-                                    FrmDialog.Type = 0
+                                    FrmDialog.Type = EcDialog.Question
                                     FrmDialog.Texte = Lang.CommentQuestion
                                     FrmDialog.ShowDialog()
                                     If FrmDialog.DialogResult = Windows.Forms.DialogResult.OK Then
@@ -126,7 +126,7 @@ Partial Public Class FrmMain
                                             Comments = FrmClavierTexte.TexteClav
                                         Else
                                             FrmClavierTexte.Dispose()
-                                            FrmDialog.Type = 2
+                                            FrmDialog.Type = EcDialog.Erreur
                                             FrmDialog.Texte = Lang.CommentQuestionRequis
                                             FrmDialog.ShowDialog()
                                             FrmDialog.Dispose()
@@ -135,7 +135,7 @@ Partial Public Class FrmMain
 
                                         If FrmClavierTexte.DialogResult = Windows.Forms.DialogResult.Cancel Then
                                             FrmClavierTexte.Dispose()
-                                            FrmDialog.Type = 2
+                                            FrmDialog.Type = EcDialog.Erreur
                                             FrmDialog.Texte = Lang.CommentQuestionRequis
                                             FrmDialog.ShowDialog()
                                             FrmDialog.Dispose()
@@ -154,7 +154,7 @@ Partial Public Class FrmMain
                             End If
                         End If
                     Else
-                        FrmDialog.Type = 2
+                        FrmDialog.Type = EcDialog.Erreur
                         FrmDialog.Texte = Lang.Erreur_Pointage & vbCrLf & Nom_Pers & vbCrLf & vbCrLf & Lang.Contact_Tech
                         FrmDialog.ShowDialog()
                         FrmDialog.Dispose()

@@ -247,7 +247,7 @@ Partial Public Class FrmMain
 
     Private Sub BackgroundWorker_Update_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker_Update.RunWorkerCompleted
         If UpdateSoft = 2 Then
-            FrmDialog.Type = 4
+            FrmDialog.Type = EcDialog.RedemarrerTemp
             FrmDialog.Texte = Lang.RestartSoft
             FrmDialog.ShowDialog()
             If FrmDialog.DialogResult = DialogResult.OK Then
@@ -263,7 +263,7 @@ Partial Public Class FrmMain
             ModCheckVersion.Load(AppPath)
             ModCheckVersion.CheckVersion.RemoveAll(Function(CheckVersion As ModCheckVersion.DefCheckVersion) CheckVersion.Logiciel <> "Pointeuse")
             If ModCheckVersion.CheckVersion.Count > 0 AndAlso Convert.ToDecimal(ModCheckVersion.CheckVersion(0).Version.ToString.Replace(".", String.Empty).Replace(",", String.Empty).Trim.PadRight(3, "0"c), System.Globalization.CultureInfo.CurrentCulture) / 100 > Params.VersionLogiciel Then
-                FrmDialog.Type = 6
+                FrmDialog.Type = EcDialog.AnnulerTemp
                 FrmDialog.Texte = Lang.MajFound
                 FrmDialog.ShowDialog()
                 If FrmDialog.DialogResult = DialogResult.OK Then
@@ -458,7 +458,7 @@ Partial Public Class FrmMain
                 FrmLogin.Dispose()
             End If
         Else
-            FrmDialog.Type = 3
+            FrmDialog.Type = EcDialog.Arret
             FrmDialog.Texte = Lang.Registration0 & vbCrLf & Lang.Registration1 & vbCrLf & Lang.Registration2
             FrmDialog.ShowDialog()
             FrmDialog.Dispose()
@@ -549,7 +549,7 @@ Partial Public Class FrmMain
                 Timer_Hour.Enabled = True
             End If
         Else
-            FrmDialog.Type = 3
+            FrmDialog.Type = EcDialog.Arret
             FrmDialog.Texte = Lang.Registration1 & vbCrLf & Lang.Registration2
             FrmDialog.ShowDialog()
             FrmDialog.Dispose()
@@ -644,7 +644,7 @@ Partial Public Class FrmMain
         Dim Str As String = DateDiff(DateInterval.Day, Now, DateFinRegist) & " Licence Days"
         ' A full licence has no end, and an unknown state no days to show.
         If Licence = EcLicence.Full OrElse LicenceName(Licence) = "???" Then Str = ""
-        FrmDialog.Type = 1
+        FrmDialog.Type = EcDialog.Information
         FrmDialog.Texte = Lang.Licence & " " & LicenceName(Licence) & vbCrLf & Str
         FrmDialog.ShowDialog()
         FrmDialog.Dispose()
