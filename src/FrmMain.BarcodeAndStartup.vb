@@ -34,7 +34,7 @@ Partial Public Class FrmMain
 
     Private Sub TextBox_Barcode_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox_Barcode.KeyPress
         ' The scanner ends each badge with Enter. Marking it handled keeps Enter out of the box.
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             e.Handled = True
 
             Dim IDU As Integer = FindUserBarcode(TextBox_Barcode.Text)
