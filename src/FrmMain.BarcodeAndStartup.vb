@@ -259,7 +259,7 @@ Partial Public Class FrmMain
 
                                 .Region = ClassShape.RoundedRegion(.Size, 10, ClassShape.Corner.None)
 
-                                Panel_Personnel.Controls.Add(CType(NewBPointage, Control))
+                                Panel_Personnel.Controls.Add(NewBPointage)
                                 AddHandler .Click, AddressOf Bouttons_Perso_Click
                             End With
 
@@ -386,8 +386,7 @@ Partial Public Class FrmMain
         Dim Images As String() = IO.Directory.GetFiles(IO.Path.Combine(AppPath, "Photos"), "*.png")
         Array.Sort(Images)
         For i As Integer = 0 To Images.Length - 1
-            Dim NewImage As System.Drawing.Image = ResizeImage(System.Drawing.Image.FromFile(Images(i)), New System.Drawing.Size(64, 64), True)
-            ImagesAutre.Images.Add(NewImage)
+            ImagesAutre.Images.Add(ResizeImage(System.Drawing.Image.FromFile(Images(i)), New System.Drawing.Size(64, 64), True))
         Next
 
         ' Pays: same index as ImageList_Pays; "United_Kingdom.png" gives "United Kingdom".
@@ -398,8 +397,7 @@ Partial Public Class FrmMain
             Using Flag As Image = System.Drawing.Image.FromFile(Pays(i))
                 ImageList_Pays.Images.Add(New Bitmap(Flag))
             End Using
-            Dim NameFile As New IO.FileInfo(Pays(i))
-            Pays(i) = NameFile.Name
+            Pays(i) = New IO.FileInfo(Pays(i)).Name
             Pays(i) = Pays(i).Replace(".png", String.Empty).Replace("_", " ")
         Next
 
