@@ -7,14 +7,14 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub ZKFPrint_OnCapture(sender As Object, e As AxZKFPEngXControl.IZKFPEngXEvents_OnCaptureEvent)
-        Dim ID As Integer = 1
+        Dim ProcessedNum As Integer = 1
         Dim score As Integer = 1
-        Dim ret As Integer = 1
-        ' ret is the staff ID matched in the fingerprint cache and is used as the Personnels key
+        Dim IDUser As Integer = 1
+        ' IDUser is the staff ID matched in the fingerprint cache and is used as the Personnels key
         ' below; -1 means no match.
-        ret = ZkFinger.IdentificationInFPCacheDB(ZkMenoire, e.aTemplate, score, ID)
+        IDUser = ZkFinger.IdentificationInFPCacheDB(ZkMenoire, e.aTemplate, score, ProcessedNum)
 
-        If ret <> -1 Then
+        If IDUser <> -1 Then
             ZkFinger.ControlSensor(11, 1)
             e.aTemplate = Nothing
             UseLogiciel = Now
@@ -28,11 +28,11 @@ Partial Public Class FrmMain
 
             ' U(0) to U(9) follow the order of this column list, so reordering the columns shifts
             ' every index read below.
-            Dim U() As String = Split(SelectRecord("Personnels", "ID", ret, "=", "Name;Statuts;Pass;DebPause;DebPointage;DebutPoint;IDPoint;IDPause;Type;WebPoint", "*"), ";")
+            Dim U() As String = Split(SelectRecord("Personnels", "ID", IDUser, "=", "Name;Statuts;Pass;DebPause;DebPointage;DebutPoint;IDPoint;IDPause;Type;WebPoint", "*"), ";")
 
 
             Dim Nom_Pers As String = U(0)
-            Dim type_repas As Integer = Val(U(1))
+            Dim Statut_User As Integer = Val(U(1))
             Dim mdp As String = U(2)
             Dim debut_pause As String = U(3)
             Dim date_pointage As String = U(4)
@@ -64,11 +64,11 @@ Partial Public Class FrmMain
             End If
 
             FrmPointage.Nom = Nom_Pers
-            FrmPointage.Type = type_repas
-            FrmPointage.Perso = ret
-            FrmPointage.Repas = CountTypePointage(ret, 3)
+            FrmPointage.Type = Statut_User
+            FrmPointage.Perso = IDUser
+            FrmPointage.Repas = CountTypePointage(IDUser, 3)
             FrmPointage.Cadre = cadre
-            FrmPointage.CadreStatut = CountTypePointage(ret, 1)
+            FrmPointage.CadreStatut = CountTypePointage(IDUser, 1)
             FrmPointage.ShowDialog()
             ' The chosen action is read before Dispose. 0 stops, 1 starts work, 2 starts a break,
             ' 3 records a meal and 4 returns without recording.
@@ -84,10 +84,10 @@ Partial Public Class FrmMain
                     If IDPoint <> -1 Then
                         'Pointage existant
                         If IDPause <> -1 Then
-                            UpdateRecord("Pointages", IDPause, "Fin", DateToDB(Now), "Etat", False, "Type", type_repas, "Designation", "")
-                            UpdateRecord("Personnels", ret, "Statuts", 1, "IDPause", -1, "DebPause", String.Empty, "Web", String.Empty)
+                            UpdateRecord("Pointages", IDPause, "Fin", DateToDB(Now), "Etat", False, "Type", Statut_User, "Designation", "")
+                            UpdateRecord("Personnels", IDUser, "Statuts", 1, "IDPause", -1, "DebPause", String.Empty, "Web", String.Empty)
                             If Networks.ActiveGoogle = True Then
-                                UpdateCalendar(Nom_Pers, type_repas, CDate(SelectRecord("Pointages", "ID", IDPause, "=", "Debut", "*")), Now)
+                                UpdateCalendar(Nom_Pers, Statut_User, CDate(SelectRecord("Pointages", "ID", IDPause, "=", "Debut", "*")), Now)
                             End If
 
                         Else
@@ -145,12 +145,12 @@ Partial Public Class FrmMain
                                     Loop
                                     FrmClavierTexte.Dispose()
                             End Select
-                            UpdateRecord("Pointages", IDPoint, "Fin", EndDateNew, "Etat", False, "Type", type_repas, "Designation", Comments)
+                            UpdateRecord("Pointages", IDPoint, "Fin", EndDateNew, "Etat", False, "Type", Statut_User, "Designation", Comments)
                             ' Closing the shift resets status to 0 and clears both open-record IDs
                             ' and both display texts.
-                            UpdateRecord("Personnels", ret, "Statuts", 0, "IDPoint", -1, "IDPause", -1, "DebPause", String.Empty, "DebPointage", String.Empty, "Web", String.Empty)
+                            UpdateRecord("Personnels", IDUser, "Statuts", 0, "IDPoint", -1, "IDPause", -1, "DebPause", String.Empty, "DebPointage", String.Empty, "Web", String.Empty)
                             If Networks.ActiveGoogle = True Then
-                                UpdateCalendar(Nom_Pers, type_repas, CDate(SelectRecord("Pointages", "ID", IDPoint, "=", "Debut", "*")), StartDateNew)
+                                UpdateCalendar(Nom_Pers, Statut_User, CDate(SelectRecord("Pointages", "ID", IDPoint, "=", "Debut", "*")), StartDateNew)
                             End If
                         End If
                     Else
@@ -158,7 +158,7 @@ Partial Public Class FrmMain
                         FrmDialog.Texte = Lang.Erreur_Pointage & vbCrLf & Nom_Pers & vbCrLf & vbCrLf & Lang.Contact_Tech
                         FrmDialog.ShowDialog()
                         FrmDialog.Dispose()
-                        Log_Write(Lang.Erreur_Pointage & vbCrLf & Nom_Pers & vbCrLf & "ID Personnel : " & ret & vbCrLf & "ID Pointage : " & IDPoint & vbCrLf & "ID Pause : " & IDPause)
+                        Log_Write(Lang.Erreur_Pointage & vbCrLf & Nom_Pers & vbCrLf & "ID Personnel : " & IDUser & vbCrLf & "ID Pointage : " & IDPoint & vbCrLf & "ID Pause : " & IDPause)
                         Exit Sub
                     End If
                 Case Is = 1, 2
@@ -168,21 +168,21 @@ Partial Public Class FrmMain
                     ' and minute parts are used.
                     If cadre = False Then
                         ' Etat True marks the record as open until a stop sets it False.
-                        Dim NewID As Integer = InsertRecordID("Pointages", "IDUtilisateur", ret, "Debut", DateToDB(Now), "Type", TypeDoing, "Etat", True)
+                        Dim NewID As Integer = InsertRecordID("Pointages", "IDUtilisateur", IDUser, "Debut", DateToDB(Now), "Type", TypeDoing, "Etat", True)
                         Select Case TypeDoing
                             Case Is = 1
-                                UpdateRecord("Personnels", ret, "IDPoint", NewID, "IDPause", -1, "DebPointage", Lang.Debut_Travail & " : " & Now.ToShortTimeString, "DebPause", String.Empty, "Statuts", 1, "Web", String.Empty)
+                                UpdateRecord("Personnels", IDUser, "IDPoint", NewID, "IDPause", -1, "DebPointage", Lang.Debut_Travail & " : " & Now.ToShortTimeString, "DebPause", String.Empty, "Statuts", 1, "Web", String.Empty)
                             Case Is = 2
-                                UpdateRecord("Personnels", ret, "IDPause", NewID, "DebPause", Lang.Debut_Pause & " : " & Now.ToShortTimeString, "Statuts", 2, "Web", String.Empty)
+                                UpdateRecord("Personnels", IDUser, "IDPause", NewID, "DebPause", Lang.Debut_Pause & " : " & Now.ToShortTimeString, "Statuts", 2, "Web", String.Empty)
                         End Select
                     Else
-                        InsertRecord("Pointages", "IDUtilisateur", ret, "Debut", DateToDB(Now), "Fin", DateToDB(Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute)), "Type", 1, "Etat", False)
+                        InsertRecord("Pointages", "IDUtilisateur", IDUser, "Debut", DateToDB(Now), "Fin", DateToDB(Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute)), "Type", 1, "Etat", False)
                         If Networks.ActiveGoogle = True Then UpdateCalendar(Nom_Pers, 1, Now, Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute))
                     End If
                 Case Is = 3
                     ' A meal is stored already closed, lasting Duree_Repas minutes; 45 at 12:00
                     ' gives 12:00 to 12:45. Staff status is left unchanged.
-                    InsertRecord("Pointages", "IDUtilisateur", ret, "Debut", DateToDB(Now), "Fin", DateToDB(Now.AddMinutes(Params.Duree_Repas)), "Type", 3, "Etat", False)
+                    InsertRecord("Pointages", "IDUtilisateur", IDUser, "Debut", DateToDB(Now), "Fin", DateToDB(Now.AddMinutes(Params.Duree_Repas)), "Type", 3, "Etat", False)
                     If Networks.ActiveGoogle = True Then UpdateCalendar(Nom_Pers, 3, Now, Now.AddMinutes(Params.Duree_Repas))
             End Select
             Refresh_Bouton_Personnel()
