@@ -340,25 +340,25 @@ Partial Public Class FrmMain
 
         If Pos_Service > 0 Then
 
-            Dim Bout_Suivant As New Button
-            Bout_Suivant.Top = 0
-            Bout_Suivant.Width = 50
-            Bout_Suivant.Height = 80
-            Bout_Suivant.Left = 0
-            Bout_Suivant.Tag = Pos_Service - Nb_Bouts
-            Bout_Suivant.FlatStyle = FlatStyle.Flat
-            Bout_Suivant.BackColor = ColorPointageNoWork
-            Bout_Suivant.ForeColor = Color.Black
-            Bout_Suivant.Image = ImageList_Button_Next.Images(1)
-            Panel_Service.Controls.Add(Bout_Suivant)
-            AddHandler Bout_Suivant.Click, AddressOf Bouttons_Service_PlusMoins
+            Dim Bout_Precedent As New Button
+            Bout_Precedent.Top = 0
+            Bout_Precedent.Width = 50
+            Bout_Precedent.Height = 80
+            Bout_Precedent.Left = 0
+            Bout_Precedent.Tag = Pos_Service - Nb_Bouts
+            Bout_Precedent.FlatStyle = FlatStyle.Flat
+            Bout_Precedent.BackColor = ColorPointageNoWork
+            Bout_Precedent.ForeColor = Color.Black
+            Bout_Precedent.Image = ImageList_Button_Next.Images(1)
+            Panel_Service.Controls.Add(Bout_Precedent)
+            AddHandler Bout_Precedent.Click, AddressOf Bouttons_Service_PlusMoins
             Position = 56
 
         Else
 
-            Dim Autre As New BService
+            Dim Bout_Tous As New BService
 
-            With Autre
+            With Bout_Tous
                 .Font = New Font("Segoe UI Light", 10)
                 .BackColor = ColorPointageNoWork
                 .Left = nb_Bouton * 200 + Position
@@ -368,7 +368,7 @@ Partial Public Class FrmMain
                 .Texte = Lang.AllWoker
                 .Visible = True
                 .Region = ClassShape.RoundedRegion(.Size, 10, ClassShape.Corner.None)
-                Panel_Service.Controls.Add(Autre)
+                Panel_Service.Controls.Add(Bout_Tous)
                 AddHandler .Click, AddressOf Bouttons_Service_Click
             End With
 
