@@ -120,7 +120,7 @@ Partial Public Class FrmMain
                             If Networks.ActiveGoogle Then
                                 ' The calendar entry runs from the stored start to the moment of
                                 ' the scan.
-                                UpdateCalendar(UserTxt, 1, CDate(SelectRecord("Pointages", "ID", UserPoint, "=", "Debut", "*", "", "", "=", "", "", "", "", "")), DateNow)
+                                UpdateCalendar(UserTxt, EcStatut.Travail, CDate(SelectRecord("Pointages", "ID", UserPoint, "=", "Debut", "*", "", "", "=", "", "", "", "", "")), DateNow)
                             End If
                     End Select
 
@@ -273,10 +273,10 @@ Partial Public Class FrmMain
 
         ' Every control here is a BPointage because the panel was cleared before filling.
         For Each Item As BPointage In Panel_Personnel.Controls
-            Item.Pause = CountTypePointage(Item.Tag, 2)
-            Item.Repas = CountTypePointage(Item.Tag, 3)
+            Item.Pause = CountTypePointage(Item.Tag, EcStatut.Pause)
+            Item.Repas = CountTypePointage(Item.Tag, EcStatut.Repas)
             Item.StatutImage = TestStatutUser(Item.Tag)
-            If Item.Cadre Then Item.CadreStatut = CountTypePointage(Item.Tag, 1)
+            If Item.Cadre Then Item.CadreStatut = CountTypePointage(Item.Tag, EcStatut.Travail)
 
             ' This stamp is set only when at least one tile exists.
             LastrefreshUser = Now

@@ -250,7 +250,7 @@ Partial Public Class FrmMain
                         Bouton.Refresh()
 
                         If Networks.ActiveGoogle Then
-                            UpdateCalendar(Bouton.Text1, 1, Now, Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute))
+                            UpdateCalendar(Bouton.Text1, EcStatut.Travail, Now, Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute))
                         End If
 
                     End If
@@ -264,7 +264,7 @@ Partial Public Class FrmMain
                     Bouton.Refresh()
 
                     If Networks.ActiveGoogle Then
-                        UpdateCalendar(Bouton.Text1, 3, Now, Now.AddMinutes(Params.Duree_Repas))
+                        UpdateCalendar(Bouton.Text1, EcStatut.Repas, Now, Now.AddMinutes(Params.Duree_Repas))
                     End If
 
             End Select
@@ -299,11 +299,11 @@ Partial Public Class FrmMain
                 Bouton.IdPointage = CInt(Info(3))
                 Bouton.IdPause = CInt(Info(4))
 
-                Bouton.Pause = CountTypePointage(CInt(Bouton.Tag), 2)
-                Bouton.Repas = CountTypePointage(CInt(Bouton.Tag), 3)
+                Bouton.Pause = CountTypePointage(CInt(Bouton.Tag), EcStatut.Pause)
+                Bouton.Repas = CountTypePointage(CInt(Bouton.Tag), EcStatut.Repas)
 
                 If Bouton.Cadre = True Then
-                    Bouton.CadreStatut = CountTypePointage(CInt(Bouton.Tag), 1)
+                    Bouton.CadreStatut = CountTypePointage(CInt(Bouton.Tag), EcStatut.Travail)
                 End If
 
                 If Bouton.StatutWeb > 0 Then

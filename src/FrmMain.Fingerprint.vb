@@ -66,9 +66,9 @@ Partial Public Class FrmMain
             FrmPointage.Nom = Nom_Pers
             FrmPointage.Type = Statut_User
             FrmPointage.Perso = IDUser
-            FrmPointage.Repas = CountTypePointage(IDUser, 3)
+            FrmPointage.Repas = CountTypePointage(IDUser, EcStatut.Repas)
             FrmPointage.Cadre = cadre
-            FrmPointage.CadreStatut = CountTypePointage(IDUser, 1)
+            FrmPointage.CadreStatut = CountTypePointage(IDUser, EcStatut.Travail)
             FrmPointage.ShowDialog()
             ' The chosen action is read before Dispose. 0 stops, 1 starts work, 2 starts a break,
             ' 3 records a meal and 4 returns without recording.
@@ -177,13 +177,13 @@ Partial Public Class FrmMain
                         End Select
                     Else
                         InsertRecord("Pointages", "IDUtilisateur", IDUser, "Debut", DateToDB(Now), "Fin", DateToDB(Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute)), "Type", 1, "Etat", False)
-                        If Networks.ActiveGoogle = True Then UpdateCalendar(Nom_Pers, 1, Now, Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute))
+                        If Networks.ActiveGoogle = True Then UpdateCalendar(Nom_Pers, EcStatut.Travail, Now, Now.AddHours(Params.ExecutiveStaffHours.Hour).AddMinutes(Params.ExecutiveStaffHours.Minute))
                     End If
                 Case Is = 3
                     ' A meal is stored already closed, lasting Duree_Repas minutes; 45 at 12:00
                     ' gives 12:00 to 12:45. Staff status is left unchanged.
                     InsertRecord("Pointages", "IDUtilisateur", IDUser, "Debut", DateToDB(Now), "Fin", DateToDB(Now.AddMinutes(Params.Duree_Repas)), "Type", 3, "Etat", False)
-                    If Networks.ActiveGoogle = True Then UpdateCalendar(Nom_Pers, 3, Now, Now.AddMinutes(Params.Duree_Repas))
+                    If Networks.ActiveGoogle = True Then UpdateCalendar(Nom_Pers, EcStatut.Repas, Now, Now.AddMinutes(Params.Duree_Repas))
             End Select
             Refresh_Bouton_Personnel()
         Else

@@ -633,14 +633,14 @@ Partial Public Class FrmMain
 
                         Select Case CInt(CDat(4))
 
-                            Case 1 : TypeP = Lang.Work
-                            Case 2 : TypeP = Lang.Pause
-                            Case 3 : TypeP = Lang.Repas
-                            Case 4 : TypeP = Lang.Absence
-                            Case 5 : TypeP = Lang.Maladie
-                            Case 6 : TypeP = Lang.Conge
-                            Case 7 : TypeP = Lang.RecoveryTime
-                            Case 8 : TypeP = Lang.RTT
+                            Case EcStatut.Travail : TypeP = Lang.Work
+                            Case EcStatut.Pause : TypeP = Lang.Pause
+                            Case EcStatut.Repas : TypeP = Lang.Repas
+                            Case EcStatut.Absence : TypeP = Lang.Absence
+                            Case EcStatut.Maladie : TypeP = Lang.Maladie
+                            Case EcStatut.Congé : TypeP = Lang.Conge
+                            Case EcStatut.Recup : TypeP = Lang.RecoveryTime
+                            Case EcStatut.RTT : TypeP = Lang.RTT
 
                         End Select
 
