@@ -252,7 +252,7 @@ namespace BelbeFen
                       }
                   }
 
-                  withBlock.Tag = RuntimeHelpers.GetObjectValue(rdr["ID"]);
+                  withBlock.Tag = rdr["ID"];
                   withBlock.Text1 = Conversions.ToString(rdr["Name"]);
                   withBlock.IdPointage = Conversions.ToInteger(rdr["IDPoint"]);
                   withBlock.IdPause = Conversions.ToInteger(rdr["IDPause"]);

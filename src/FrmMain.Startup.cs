@@ -10,16 +10,16 @@ using Microsoft.VisualBasic.CompilerServices;
 
 namespace BelbeFen
 {
-    public partial class FrmMain : global::System.Windows.Forms.Form
+    public partial class FrmMain : System.Windows.Forms.Form
     {
         /// <summary>
         /// Runs once per start: the timer disables itself first so a later tick cannot repeat the
         /// whole startup sequence.
         /// </summary>
-        private void Timer_LoadForm_Tick(object sender, global::System.EventArgs e)
+        private void Timer_LoadForm_Tick(object sender, System.EventArgs e)
         {
             Timer_LoadForm.Enabled = false;
-            Main_HandleCreated(RuntimeHelpers.GetObjectValue(sender), e);
+            Main_HandleCreated(sender, e);
             // AppPath must exist before Network.xml is looked up or saved below.
             if (Directory.Exists(ModVariable.AppPath) == false)
             {
@@ -84,7 +84,7 @@ namespace BelbeFen
                 // The built-in France flag is written first; the shipped Flags folder is then
                 // copied over it with overwrite on.
                 ImageList_Pays.Images[0].Save(Path.Combine(Path.Combine(ModVariable.AppPath, "Flags"), "France.png"));
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyDirectory(Path.Combine(Application.StartupPath, "Flags"), Path.Combine(ModVariable.AppPath, "Flags"), true);
+                My.MyProject.Computer.FileSystem.CopyDirectory(Path.Combine(Application.StartupPath, "Flags"), Path.Combine(ModVariable.AppPath, "Flags"), true);
             }
 
             if (!Directory.Exists(Path.Combine(ModVariable.AppPath, "Langage")))
@@ -101,32 +101,32 @@ namespace BelbeFen
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Langage", "English.xml")) == false)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "English.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml"), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "English.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml"), true);
             }
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Langage", "Portugues.xml")) == false)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Portugues.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml"), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Portugues.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml"), true);
             }
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Langage", "Deutsch.xml")) == false)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Deutsch.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml"), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Deutsch.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml"), true);
             }
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Langage", "Español.xml")) == false)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Español.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml"), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Español.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml"), true);
             }
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Langage", "Italiano.xml")) == false)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Italiano.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml"), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Italiano.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml"), true);
             }
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Langage", "Nederlands.xml")) == false)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Nederlands.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml"), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Nederlands.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml"), true);
             }
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Langage", "PP-fr.txt")) == false)
@@ -164,7 +164,7 @@ namespace BelbeFen
             for (int i = 0; i <= loopTo; i++)
             {
                 // Each photo is shrunk to 64x64 before it goes into the image list.
-                global::System.Drawing.Image NewImage = ModVariable.ResizeImage(Image.FromFile(Images[i]), new global::System.Drawing.Size(64, 64), true);
+                System.Drawing.Image NewImage = ModVariable.ResizeImage(Image.FromFile(Images[i]), new System.Drawing.Size(64, 64), true);
                 Image_Autre.Images.Add(NewImage);
             }
 
@@ -195,7 +195,7 @@ namespace BelbeFen
                 // released once the image is built; the picture box gets a copy, as an image read
                 // from a stream needs that stream for its life.
                 using (var fs = new FileStream(Path.Combine(ModVariable.AppPath, "logo.png"), FileMode.Open, FileAccess.Read))
-                using (var Logo = global::System.Drawing.Image.FromStream(fs))
+                using (var Logo = System.Drawing.Image.FromStream(fs))
                 {
                     PictureBox_Logo.Image = new Bitmap(Logo);
                 }
@@ -206,14 +206,14 @@ namespace BelbeFen
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Theme.xml")) == false)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Theme.xml")), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Theme.xml")), true);
             }
 
             // Message.xml lives in LocalPath, not AppPath, so each workstation keeps its own copy
             // even in network mode. It is copied only when the shipped file exists.
             if (File.Exists(Path.Combine(ModVariable.LocalPath, "Message.xml")) == false && File.Exists(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml")) == true)
             {
-                BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml"), Path.Combine(Path.Combine(ModVariable.LocalPath, "Message.xml")), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml"), Path.Combine(Path.Combine(ModVariable.LocalPath, "Message.xml")), true);
             }
 
             // Chargement des paramétres
@@ -235,7 +235,7 @@ namespace BelbeFen
                     // files that are missing were already copied earlier in this method.
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml"));
                     Application.DoEvents();
-                    BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml")), true);
                 }
 
                 // Création des langages
@@ -250,42 +250,42 @@ namespace BelbeFen
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml"));
                     Application.DoEvents();
-                    BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "English.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "English.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml")), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")) == true)
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml"));
                     Application.DoEvents();
-                    BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Portugues.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Portugues.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")) == true)
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml"));
                     Application.DoEvents();
-                    BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Deutsch.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Deutsch.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")) == true)
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml"));
                     Application.DoEvents();
-                    BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Español.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Español.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")) == true)
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml"));
                     Application.DoEvents();
-                    BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Italiano.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Italiano.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml")) == true)
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml"));
                     Application.DoEvents();
-                    BelbeFen.My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Nederlands.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Nederlands.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml")), true);
                 }
             }
 
@@ -297,8 +297,8 @@ namespace BelbeFen
                 ModVariable.Log_Write("No good Version Network...");
                 // The splash screen is closed first so it does not sit over the modal dialog.
                 My.MyProject.Forms.FrmSplashScreen.Fermeture();
-                BelbeFen.My.MyProject.Forms.FrmDialog.Texte = "Pointeuse " + ModLang.Lang.NetworkNoGoodVersion;
-                BelbeFen.My.MyProject.Forms.FrmDialog.Type = 8;
+                My.MyProject.Forms.FrmDialog.Texte = "Pointeuse " + ModLang.Lang.NetworkNoGoodVersion;
+                My.MyProject.Forms.FrmDialog.Type = 8;
                 My.MyProject.Forms.FrmDialog.ShowDialog();
                 My.MyProject.Forms.FrmDialog.Dispose();
             }
@@ -464,7 +464,7 @@ namespace BelbeFen
                                 My.MyProject.Computer.FileSystem.CopyDirectory(Path.Combine(My.MyProject.Computer.FileSystem.SpecialDirectories.MyDocuments, "TELBELIX", "Time Clock", "PDF"), Path.Combine(ModVariable.AppPath, "PDF"), true);
                                 Application.DoEvents();
                             }
-                            catch (global::System.Exception ex)
+                            catch (System.Exception ex)
                             {
                                 ProjectData.SetProjectError(ex);
                                 var ex2 = ex;
