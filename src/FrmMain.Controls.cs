@@ -181,7 +181,7 @@ namespace BelbeFen
           {
             while (rdr.Read())
             {
-              if (rdr.HasRows == true)
+              if (rdr.HasRows)
               {
                 if (x >= Conversion.Int(Panel_Personnel.Width / 220d))
                 {

@@ -79,7 +79,7 @@ namespace BelbeFen
 			if (Go)
 			{
 				Files.Add(Path.Combine(ModParam.Params.Repertoire_PDF, ModPDF.StatistiqueGlobalPDF(DateFrom, DateTo, false)));
-				if (ModParam.Params.ActiveCSV == true)
+				if (ModParam.Params.ActiveCSV)
 					Files.Add(Path.Combine(ModParam.Params.Repertoire_PDF, ModPDF.StatistiqueGlobalCSV(DateFrom, DateTo, false)));
 				AdrMail.Add(ModParam.Params.Email);
 				if (ModParam.Params.Autre_Email != string.Empty)
@@ -89,7 +89,7 @@ namespace BelbeFen
 						AdrMail.Add(Adr[i]);
 				}
 
-				if (ModPostVersion.SendEmail("Pointeuse", "reports@vendor.example", AdrMail, ModLang.Lang.PointageFrom + " " + DateFrom.ToShortDateString() + " " + ModLang.Lang.PointageTo + " " + DateTo.ToShortDateString(), ModLang.Lang.MessageHello + ",<br><br>" + ModLang.Lang.MessageCorps + "<br><br>" + ModLang.Lang.MessageEnd + ",<br><br>" + ModParam.Params.Company, Files) == true)
+				if (ModPostVersion.SendEmail("Pointeuse", "reports@vendor.example", AdrMail, ModLang.Lang.PointageFrom + " " + DateFrom.ToShortDateString() + " " + ModLang.Lang.PointageTo + " " + DateTo.ToShortDateString(), ModLang.Lang.MessageHello + ",<br><br>" + ModLang.Lang.MessageCorps + "<br><br>" + ModLang.Lang.MessageEnd + ",<br><br>" + ModParam.Params.Company, Files))
 				{
 					ModVariable.Log_Write("Mail Ok : Rapport Global...");
 					switch (ModParam.Params.TypeRapportGlobal)
@@ -227,7 +227,7 @@ namespace BelbeFen
 					for (int i = 0, loopTo3 = IDs.Length - 1; i <= loopTo3; i++)
 					{
 						Files.Add(Path.Combine(ModParam.Params.Repertoire_PDF, ModPDF.StatistiqueUserPDF(DateFrom, DateTo, Conversions.ToInteger(IDs[i]))));
-						if (ModParam.Params.ActiveCSV == true)
+						if (ModParam.Params.ActiveCSV)
 							Files.Add(Path.Combine(ModParam.Params.Repertoire_PDF, ModPDF.StatistiqueUserCSV(DateFrom, DateTo, Conversions.ToInteger(IDs[i]))));
 					}
 
@@ -239,7 +239,7 @@ namespace BelbeFen
 							AdrMail.Add(Adr[i]);
 					}
 
-					if (ModPostVersion.SendEmail("Pointeuse", "reports@vendor.example", AdrMail, ModLang.Lang.PointageFrom + " " + DateFrom.ToShortDateString() + " " + ModLang.Lang.PointageTo + " " + DateTo.ToShortDateString(), ModLang.Lang.MessageHello + ",<br><br>" + ModLang.Lang.MessageCorps + "<br><br>" + ModLang.Lang.MessageEnd + ",<br><br>" + ModParam.Params.Company, Files) == true)
+					if (ModPostVersion.SendEmail("Pointeuse", "reports@vendor.example", AdrMail, ModLang.Lang.PointageFrom + " " + DateFrom.ToShortDateString() + " " + ModLang.Lang.PointageTo + " " + DateTo.ToShortDateString(), ModLang.Lang.MessageHello + ",<br><br>" + ModLang.Lang.MessageCorps + "<br><br>" + ModLang.Lang.MessageEnd + ",<br><br>" + ModParam.Params.Company, Files))
 					{
 						ModVariable.Log_Write("Mail Ok : Rapport User...");
 						switch (ModParam.Params.TypeRapportUser)
@@ -335,7 +335,7 @@ namespace BelbeFen
 						ModVariable.Log_Write("No Rapport for : " + users[i + 3]);
 				}
 
-				if (ok == true)
+				if (ok)
 				{
 					if ((int)DateAndTime.Now.DayOfWeek != ModParam.Params.ActiveRapportForUserDays)
 					{
@@ -363,14 +363,14 @@ namespace BelbeFen
 					Files = new Collection<string>();
 					AdrMail = new Collection<string>();
 					Files.Add(Path.Combine(ModParam.Params.Repertoire_PDF, ModPDF.StatistiqueUserPDF(DateFrom, DateTo, Conversions.ToInteger(users[i]))));
-					if (ModParam.Params.ActiveCSV == true)
+					if (ModParam.Params.ActiveCSV)
 						Files.Add(Path.Combine(ModParam.Params.Repertoire_PDF, ModPDF.StatistiqueUserCSV(DateFrom, DateTo, Conversions.ToInteger(users[i]))));
 					string[] Adr = Strings.Split(Strings.Replace(users[i + 1], ",", ";"), ";", -1, CompareMethod.Binary);
 					for (int k = 0, loopTo3 = Adr.Length - 1; k <= loopTo3; k++)
 						AdrMail.Add(Adr[k]);
 					if (AdrMail.Count > 0)
 					{
-						if (ModPostVersion.SendEmail("Pointeuse", "reports@vendor.example", AdrMail, ModLang.Lang.PointageFrom + " " + DateFrom.ToShortDateString() + " " + ModLang.Lang.PointageTo + " " + DateTo.ToShortDateString() + " : " + users[i + 3], ModLang.Lang.MessageHello + ",<br><br>" + ModLang.Lang.MessageCorps + "<br><br>" + ModLang.Lang.MessageEnd + ",<br><br>" + ModParam.Params.Company, Files) == true)
+						if (ModPostVersion.SendEmail("Pointeuse", "reports@vendor.example", AdrMail, ModLang.Lang.PointageFrom + " " + DateFrom.ToShortDateString() + " " + ModLang.Lang.PointageTo + " " + DateTo.ToShortDateString() + " : " + users[i + 3], ModLang.Lang.MessageHello + ",<br><br>" + ModLang.Lang.MessageCorps + "<br><br>" + ModLang.Lang.MessageEnd + ",<br><br>" + ModParam.Params.Company, Files))
 						{
 							ModVariable.Log_Write("Rapport To User OK : " + users[i + 3]);
 							ModSQLite.UpdateRecord("Personnels", users[i], "DateRapport", ModSQLite.DateToDB(DateAndTime.Now.AddDays(7d), true), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "");
@@ -403,7 +403,7 @@ namespace BelbeFen
 					string[] Us = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", LastID, ">", "ID;Name;Service;Email;Statuts", "*", "", "", "=", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";", -1, CompareMethod.Binary);
 					LastID = Us[0];
 					Console.WriteLine("Send User ID : " + Us[0] + " (" + Conversions.ToString(i) + ")");
-					if (Us[0] != string.Empty && ModVariable.Internet && ModPostVersion.SendUserWeb(Conversions.ToInteger(Us[0]), Us[1], Us[2], Us[3], Conversions.ToInteger(Us[4])) == true)
+					if (Us[0] != string.Empty && ModVariable.Internet && ModPostVersion.SendUserWeb(Conversions.ToInteger(Us[0]), Us[1], Us[2], Us[3], Conversions.ToInteger(Us[4])))
 					{
 
 						Console.WriteLine("Update Personnels Send Data ID : " + Us[1]);
@@ -455,7 +455,7 @@ namespace BelbeFen
 								break;
 						}
 
-						if (ModPostVersion.SendDataWeb(Conversions.ToInteger(Us[0]), Conversions.ToInteger(Us[1]), Conversions.ToDate(Us[2]), Conversions.ToDate(Us[3]), Type, Conversions.ToInteger(Us[4]), Us[5]) == true)
+						if (ModPostVersion.SendDataWeb(Conversions.ToInteger(Us[0]), Conversions.ToInteger(Us[1]), Conversions.ToDate(Us[2]), Conversions.ToDate(Us[3]), Type, Conversions.ToInteger(Us[4]), Us[5]))
 						{
 							Console.WriteLine("Update Pointages Send Data ID : " + Us[0]);
 							ModSQLite.UpdateRecord("Pointages", Conversions.ToString(Conversions.ToInteger(Us[0])), "Web", ModSQLite.DateToDB(DateAndTime.Now, true), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "");
@@ -473,7 +473,7 @@ namespace BelbeFen
 			{
 				for (int i = ModParam.Params.ListDelWeb.Count - 1; i >= 0; i -= 1)
 				{
-					if (ModPostVersion.DelOneDataWeb(ModParam.Params.ListDelWeb[i]) == true)
+					if (ModPostVersion.DelOneDataWeb(ModParam.Params.ListDelWeb[i]))
 						ModParam.Params.ListDelWeb.RemoveAt(i);
 				}
 			}
@@ -495,7 +495,7 @@ namespace BelbeFen
 
 		private void BarcodeSet()
 		{
-			if (ModParam.Params.ActiveBarcode == true)
+			if (ModParam.Params.ActiveBarcode)
 			{
 				TextBox_Barcode.Text = string.Empty;
 				TextBox_Barcode.Focus();

@@ -33,7 +33,7 @@ namespace BelbeFen
                 ModNetwork.Load();
                 // The network folder is used only when network mode is on and a path is set; a
                 // null path counts as empty.
-                if (ModNetwork.Networks.ActiveNetWork == true && (ModNetwork.Networks.NetWorkPath ?? "") != string.Empty)
+                if (ModNetwork.Networks.ActiveNetWork && (ModNetwork.Networks.NetWorkPath ?? "") != string.Empty)
                 {
                     ModVariable.AppPath = ModNetwork.Networks.NetWorkPath;
                     // The database follows AppPath, so in network mode every workstation opens the
@@ -211,7 +211,7 @@ namespace BelbeFen
 
             // Message.xml lives in LocalPath, not AppPath, so each workstation keeps its own copy
             // even in network mode. It is copied only when the shipped file exists.
-            if (File.Exists(Path.Combine(ModVariable.LocalPath, "Message.xml")) == false && File.Exists(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml")) == true)
+            if (File.Exists(Path.Combine(ModVariable.LocalPath, "Message.xml")) == false && File.Exists(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml")))
             {
                 My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml"), Path.Combine(Path.Combine(ModVariable.LocalPath, "Message.xml")), true);
             }
@@ -228,7 +228,7 @@ namespace BelbeFen
                 // this method.
                 ModVariable.Log_Write("New Version xml...");
                 // Chargement des themes
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml")))
                 {
                     // The theme and language files are deleted and recopied so the new release's
                     // content replaces the old one. Only files that already exist are refreshed;
@@ -239,49 +239,49 @@ namespace BelbeFen
                 }
 
                 // Création des langages
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Francais.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Francais.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Francais.xml"));
                     Application.DoEvents();
                     ModLang.Save("Francais");
                 }
 
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml"));
                     Application.DoEvents();
                     My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "English.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml")), true);
                 }
 
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml"));
                     Application.DoEvents();
                     My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Portugues.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")), true);
                 }
 
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml"));
                     Application.DoEvents();
                     My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Deutsch.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")), true);
                 }
 
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml"));
                     Application.DoEvents();
                     My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Español.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")), true);
                 }
 
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml"));
                     Application.DoEvents();
                     My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Italiano.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")), true);
                 }
 
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml")) == true)
+                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml"));
                     Application.DoEvents();
@@ -292,7 +292,7 @@ namespace BelbeFen
             // If the stored version is newer than this program and network mode is on, another
             // workstation has already upgraded the shared data. The user is warned, but startup
             // still continues.
-            if (Convert.ToDecimal("Version 1.84".Replace("Version", string.Empty).Replace(".", string.Empty).Replace(",", string.Empty).Trim(), CultureInfo.CurrentCulture) / 100 < ModParam.Params.VersionLogiciel && ModNetwork.Networks.ActiveNetWork == true)
+            if (Convert.ToDecimal("Version 1.84".Replace("Version", string.Empty).Replace(".", string.Empty).Replace(",", string.Empty).Trim(), CultureInfo.CurrentCulture) / 100 < ModParam.Params.VersionLogiciel && ModNetwork.Networks.ActiveNetWork)
             {
                 ModVariable.Log_Write("No good Version Network...");
                 // The splash screen is closed first so it does not sit over the modal dialog.
@@ -434,7 +434,7 @@ namespace BelbeFen
                 My.MyProject.Forms.FrmSplashScreen.Fermeture();
                 // FirtsRun separates a fresh install from a database that has disappeared on a
                 // system already set up.
-                if (ModParam.Params.FirtsRun == true)
+                if (ModParam.Params.FirtsRun)
                 {
                     My.MyProject.Forms.FrmFirtsRun.ShowDialog();
                     My.MyProject.Forms.FrmFirtsRun.Dispose();
@@ -446,7 +446,7 @@ namespace BelbeFen
                     bool NoRestore = true;
                     // Existing data in the Documents folder is offered for recovery only once;
                     // RecupStore is set afterwards whatever the answer.
-                    if (File.Exists(Path.Combine(new[] { Path.Combine(My.MyProject.Computer.FileSystem.SpecialDirectories.MyDocuments, "TELBELIX", "Time Clock", "Base.db3") })) == true && ModParam.Params.RecupStore == false)
+                    if (File.Exists(Path.Combine(new[] { Path.Combine(My.MyProject.Computer.FileSystem.SpecialDirectories.MyDocuments, "TELBELIX", "Time Clock", "Base.db3") })) && ModParam.Params.RecupStore == false)
                     {
                         My.MyProject.Forms.FrmDialog.Texte = ModLang.Lang.RecupStore;
                         My.MyProject.Forms.FrmDialog.Type = 5;
@@ -585,12 +585,12 @@ namespace BelbeFen
                 // Files that installs older than 1.75 may still hold are removed.
                 if (Convert.ToDouble(ModParam.Params.VersionLogiciel) < 1.75d)
                 {
-                    if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "doc.rtf")) == true)
+                    if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "doc.rtf")))
                     {
                         My.MyProject.Computer.FileSystem.DeleteFile(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "doc.rtf"));
                     }
 
-                    if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "中国简约.xml")) == true)
+                    if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "中国简约.xml")))
                     {
                         My.MyProject.Computer.FileSystem.DeleteFile(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "中国简约.xml"));
                     }

@@ -67,7 +67,7 @@ namespace BelbeFen
                         My.MyProject.Forms.FrmUpdate.Download = ModCheckVersion.CheckVersion[0].NameFTP;
                         My.MyProject.Forms.FrmUpdate.ShowDialog();
 
-                        if (My.MyProject.Forms.FrmUpdate.ApplicationExit == true)
+                        if (My.MyProject.Forms.FrmUpdate.ApplicationExit)
                         {
                             My.MyProject.Forms.FrmUpdate.Dispose();
 

@@ -677,7 +677,7 @@ namespace BelbeFen
                         string responsefromserver = (new System.Text.UTF8Encoding()).GetString(responseBytes);
                         System.Windows.Forms.Application.DoEvents();
                         ModVariable.Log_Write("Send Mail : " + "\r\n" + responsefromserver);
-                        if (responsefromserver.Contains("ok") == true)
+                        if (responsefromserver.Contains("ok"))
                         {
                             SendEmailRet = true;
                         }

@@ -1381,7 +1381,7 @@ namespace BelbeFen
         /// </summary>
         public static string DateToDB(DateTime TDate, bool Heure = true)
         {
-            if (Heure == true)
+            if (Heure)
             {
                 // Month, day, hour, minute and second are zero-padded to two digits, giving
                 // "yyyy-MM-dd HH:mm:ss"; a month of 3 becomes "03". With fixed widths, text order
