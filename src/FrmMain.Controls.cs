@@ -461,7 +461,7 @@ namespace BelbeFen
                 My.MyProject.Forms.FrmDialog.Texte = ModLang.Lang.Erreur_Pointage + "\r\n" + Name + "\r\n\r\n" + ModLang.Lang.Contact_Tech;
                 My.MyProject.Forms.FrmDialog.ShowDialog();
                 My.MyProject.Forms.FrmDialog.Dispose();
-                ModVariable.Log_Write(Conversions.ToString(ModLang.Lang.Erreur_Pointage + "\r\n" + Name + "\r\nID Personnel : " + Bt.Tag + "\r\n" + "ID Pointage : " + Bt.IdPointage + "\r\n" + "ID Pause : " + Bt.IdPause));
+                ModVariable.Log_Write(ModLang.Lang.Erreur_Pointage + "\r\n" + Name + "\r\nID Personnel : " + Bt.Tag + "\r\n" + "ID Pointage : " + Bt.IdPointage + "\r\n" + "ID Pause : " + Bt.IdPause);
                 Bt.BackColor = ModVariable.ColorPointageErreur;
                 return;
               }

@@ -42,7 +42,7 @@ namespace BelbeFen
                 ModCheckVersion.Load(ModVariable.AppPath);
                 ModCheckVersion.CheckVersion.RemoveAll(CheckVersion => CheckVersion.Logiciel != "Pointeuse");
 
-                if (ModCheckVersion.CheckVersion.Count > 0 && ((decimal)Convert.ToDecimal(ModCheckVersion.CheckVersion[0].Version.ToString().
+                if (ModCheckVersion.CheckVersion.Count > 0 && (Convert.ToDecimal(ModCheckVersion.CheckVersion[0].Version.ToString().
                     Replace(".", string.Empty).Replace(",", string.Empty).Trim().PadRight(3, '0')) / 100) > ModParam.Params.VersionLogiciel)
                 {
                     My.MyProject.Forms.FrmDialog.Type = 6;

@@ -19,7 +19,7 @@ namespace BelbeFen {
 							// The "address" value is re-serialized to JSON text and parsed again
 							// into a flat dictionary. If the response has no "address", this
 							// throws and the outer catch returns empty.
-							var D = JsonConvert.DeserializeObject<Dictionary<string, object>>(JsonConvert.DeserializeObject<Dictionary<string, object>>(Reader.ReadToEnd().ToString())["address"].ToString());
+							var D = JsonConvert.DeserializeObject<Dictionary<string, object>>(JsonConvert.DeserializeObject<Dictionary<string, object>>(Reader.ReadToEnd())["address"].ToString());
 							string Ville = string.Empty;
 							try {
 								// A missing key throws and leaves the field empty. The town name

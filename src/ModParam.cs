@@ -34,14 +34,14 @@ namespace BelbeFen
                 System.Xml.Serialization.XmlSerializer xmlSerializer = new System.Xml.Serialization.XmlSerializer(typeof(ModParam.DefPointage));
                 using (StreamReader streamReader = new StreamReader(Path.Combine(Rep, "Params.xml")))
                 {
-                    using (XmlTextReader xmlTextReader = new XmlTextReader((TextReader)streamReader))
+                    using (XmlTextReader xmlTextReader = new XmlTextReader(streamReader))
                     {
                         // With no resolver, DTDs and external entities named in the file are not
                         // fetched while it is read.
                         xmlTextReader.XmlResolver = null;
                         // Params is replaced only when deserialization completes, so a partial
                         // read never becomes the current settings.
-                        Params = (ModParam.DefPointage)xmlSerializer.Deserialize((XmlReader)xmlTextReader);
+                        Params = (ModParam.DefPointage)xmlSerializer.Deserialize(xmlTextReader);
                     }
                 }
             }
@@ -124,7 +124,7 @@ namespace BelbeFen
                 // can be left empty or partial, and the next Load falls into its recovery path.
                 using (StreamWriter streamWriter = new StreamWriter(Path.Combine(Rep, "Params.xml")))
                 {
-                    xmlSerializer.Serialize((TextWriter)streamWriter, (object)Params);
+                    xmlSerializer.Serialize(streamWriter, Params);
                 }
             }
             catch (Exception ex)

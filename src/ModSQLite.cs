@@ -353,7 +353,7 @@ namespace BelbeFen
                     using (SQLiteCommand Db = new SQLiteCommand())
                     {
                         Db.Connection = cnn;
-                        Db.CommandText = sc01.ToString();
+                        Db.CommandText = sc01;
                         Db.CommandType = System.Data.CommandType.Text;
                         // All values are bound as strings. SQLite column affinity converts numeric
                         // text in INTEGER columns, while BIT and DATETIME columns keep the text as
@@ -617,7 +617,7 @@ namespace BelbeFen
                     {
                         Db.Connection = cnn;
                         Db.CommandType = System.Data.CommandType.Text;
-                        Db.CommandText = sc01.ToString();
+                        Db.CommandText = sc01;
                         Db.Parameters.AddWithValue("@V01", Value01);
                         if (Champ02 != string.Empty)
                         {
