@@ -206,14 +206,14 @@ namespace BelbeFen
 
             if (File.Exists(Path.Combine(ModVariable.AppPath, "Theme.xml")) == false)
             {
-                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Theme.xml")), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml"), Path.Combine(ModVariable.AppPath, "Theme.xml"), true);
             }
 
             // Message.xml lives in LocalPath, not AppPath, so each workstation keeps its own copy
             // even in network mode. It is copied only when the shipped file exists.
             if (File.Exists(Path.Combine(ModVariable.LocalPath, "Message.xml")) == false && File.Exists(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml")))
             {
-                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml"), Path.Combine(Path.Combine(ModVariable.LocalPath, "Message.xml")), true);
+                My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Message.xml"), Path.Combine(ModVariable.LocalPath, "Message.xml"), true);
             }
 
             // Chargement des paramétres
@@ -228,14 +228,14 @@ namespace BelbeFen
                 // this method.
                 ModVariable.Log_Write("New Version xml...");
                 // Chargement des themes
-                if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml")))
+                if (File.Exists(Path.Combine(ModVariable.AppPath, "Theme.xml")))
                 {
                     // The theme and language files are deleted and recopied so the new release's
                     // content replaces the old one. Only files that already exist are refreshed;
                     // files that are missing were already copied earlier in this method.
-                    File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml"));
+                    File.Delete(Path.Combine(ModVariable.AppPath, "Theme.xml"));
                     Application.DoEvents();
-                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath), "Theme.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Theme.xml"), Path.Combine(ModVariable.AppPath, "Theme.xml"), true);
                 }
 
                 // Création des langages
@@ -250,42 +250,42 @@ namespace BelbeFen
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml"));
                     Application.DoEvents();
-                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "English.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "English.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "English.xml"), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml"));
                     Application.DoEvents();
-                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Portugues.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Portugues.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Portugues.xml"), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml"));
                     Application.DoEvents();
-                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Deutsch.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Deutsch.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Deutsch.xml"), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml"));
                     Application.DoEvents();
-                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Español.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Español.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Español.xml"), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml"));
                     Application.DoEvents();
-                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Italiano.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Italiano.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Italiano.xml"), true);
                 }
 
                 if (File.Exists(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml")))
                 {
                     File.Delete(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml"));
                     Application.DoEvents();
-                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Nederlands.xml")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml")), true);
+                    My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Nederlands.xml"), Path.Combine(Path.Combine(ModVariable.AppPath, "Langage"), "Nederlands.xml"), true);
                 }
             }
 
@@ -446,7 +446,7 @@ namespace BelbeFen
                     bool NoRestore = true;
                     // Existing data in the Documents folder is offered for recovery only once;
                     // RecupStore is set afterwards whatever the answer.
-                    if (File.Exists(Path.Combine(new[] { Path.Combine(My.MyProject.Computer.FileSystem.SpecialDirectories.MyDocuments, "TELBELIX", "Time Clock", "Base.db3") })) && ModParam.Params.RecupStore == false)
+                    if (File.Exists(Path.Combine(My.MyProject.Computer.FileSystem.SpecialDirectories.MyDocuments, "TELBELIX", "Time Clock", "Base.db3")) && ModParam.Params.RecupStore == false)
                     {
                         My.MyProject.Forms.FrmDialog.Texte = ModLang.Lang.RecupStore;
                         My.MyProject.Forms.FrmDialog.Type = 5;
@@ -504,7 +504,7 @@ namespace BelbeFen
                         My.MyProject.Forms.FrmDialog.ShowDialog();
                         if (My.MyProject.Forms.FrmDialog.DialogResult == DialogResult.OK)
                         {
-                            My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Base.db3")), Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath), "Base.db3")), true);
+                            My.MyProject.Computer.FileSystem.CopyFile(Path.Combine(Path.Combine(Application.StartupPath, "Other"), "Base.db3"), Path.Combine(ModVariable.AppPath, "Base.db3"), true);
                         }
                         else
                         {
@@ -530,7 +530,7 @@ namespace BelbeFen
                         {
                             // The chosen backup is taken from the LocalSave folder under AppPath
                             // and restored into AppPath, then the schema is brought up to date.
-                            ModVariable.RestorLocal(Path.Combine(Path.Combine(Path.Combine(ModVariable.AppPath), "LocalSave"), My.MyProject.Forms.FrmRecupSauvegarde.NameFile), Path.Combine(ModVariable.AppPath));
+                            ModVariable.RestorLocal(Path.Combine(Path.Combine(ModVariable.AppPath, "LocalSave"), My.MyProject.Forms.FrmRecupSauvegarde.NameFile), ModVariable.AppPath);
                             ModSQLite.MakeTable("Network", "IDComputer Text,  Etat BIT");
                             ModSQLite.AddChampTable("Personnels", "Service TEXT");
                             ModSQLite.AddChampTable("Personnels", "Barcode TEXT");
