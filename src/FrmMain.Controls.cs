@@ -197,8 +197,7 @@ namespace BelbeFen
                   withBlock.Width = 214;
                   withBlock.Height = 144;
                   withBlock.Visible = true;
-                  int sex = Conversions.ToInteger(rdr["Sex"]);
-                  switch (sex)
+                  switch (Conversions.ToInteger(rdr["Sex"]))
                   {
                     case 0:
                       {

@@ -115,9 +115,8 @@ namespace BelbeFen
 							if (Jour == -1)
 								Jour = 7;
 
-							ModParam.DefPointage withBlock = ModParam.Params;
 							DateTime DayWeek = DateAndTime.Now.AddDays(Jour);
-							withBlock.DateRapportGlobal = new DateTime(DayWeek.Year, DayWeek.Month, DayWeek.Day, 0, 0, 0);
+							ModParam.Params.DateRapportGlobal = new DateTime(DayWeek.Year, DayWeek.Month, DayWeek.Day, 0, 0, 0);
 							break;
 
 						case 1:
@@ -265,9 +264,8 @@ namespace BelbeFen
 								if (Jour == -1)
 									Jour = 7;
 
-								ModParam.DefPointage withBlock = ModParam.Params;
 								DateTime DayWeek = DateAndTime.Now.AddDays(Jour);
-								withBlock.DateRapportUser = new DateTime(DayWeek.Year, DayWeek.Month, DayWeek.Day, 0, 0, 0);
+								ModParam.Params.DateRapportUser = new DateTime(DayWeek.Year, DayWeek.Month, DayWeek.Day, 0, 0, 0);
 								break;
 
 							case 1:

@@ -64,9 +64,8 @@ namespace BelbeFen
                 _withBlock.Texte = ModLang.Lang.AllWoker;
                 _withBlock.Visible = true;
                 _withBlock.Region = ModShape.RoundedRegion(_withBlock.Size, 10, ModShape.Corner.None);
-                BService but = _withBlock;
                 Panel_Service.Controls.Add(_withBlock);
-                but.Click += new EventHandler(Bouttons_Service_Click);
+                _withBlock.Click += new EventHandler(Bouttons_Service_Click);
                 Y += 1;
             }
 
@@ -87,21 +86,20 @@ namespace BelbeFen
                                 if (MyReader["Service"].ToString() != string.Empty)
                                 {
                                     var _withBlock1 = new BService();
-                                    var _withBlock1but = _withBlock1;
-                                    _withBlock1but.Font = new Font("Segoe UI Light", 10f);
-                                    _withBlock1but.BackColor = ModVariable.ColorPointageNoWork;
+                                    _withBlock1.Font = new Font("Segoe UI Light", 10f);
+                                    _withBlock1.BackColor = ModVariable.ColorPointageNoWork;
                                     if (checked((Y + 1) * 200 + 50 + Reste) < Panel_Service.Width)
                                     {
                                         // Bouton normal
-                                        _withBlock1but.Left = checked(Y * 200 + Reste);
-                                        _withBlock1but.Top = 0;
-                                        _withBlock1but.Width = 194;
-                                        _withBlock1but.Height = 74;
-                                        _withBlock1but.Texte = MyReader["Service"].ToString();
-                                        _withBlock1but.Visible = true;
-                                        _withBlock1but.Region = ModShape.RoundedRegion(_withBlock1but.Size, 10, ModShape.Corner.None);
-                                        Panel_Service.Controls.Add(_withBlock1but);
-                                        _withBlock1but.Click += new EventHandler(Bouttons_Service_Click);
+                                        _withBlock1.Left = checked(Y * 200 + Reste);
+                                        _withBlock1.Top = 0;
+                                        _withBlock1.Width = 194;
+                                        _withBlock1.Height = 74;
+                                        _withBlock1.Texte = MyReader["Service"].ToString();
+                                        _withBlock1.Visible = true;
+                                        _withBlock1.Region = ModShape.RoundedRegion(_withBlock1.Size, 10, ModShape.Corner.None);
+                                        Panel_Service.Controls.Add(_withBlock1);
+                                        _withBlock1.Click += new EventHandler(Bouttons_Service_Click);
                                     }
                                     else
                                     {
@@ -124,7 +122,7 @@ namespace BelbeFen
                                         break;
                                     }
 
-                                    _withBlock1but = null;
+                                    _withBlock1 = null;
                                     Y += 1;
                                 }
                             }

@@ -467,12 +467,11 @@ namespace BelbeFen
                             catch (System.Exception ex)
                             {
                                 ProjectData.SetProjectError(ex);
-                                var ex2 = ex;
                                 My.MyProject.Forms.FrmDialog.Type = 2;
                                 My.MyProject.Forms.FrmDialog.Texte = ModLang.Lang.WarningRestore + "\r\n" + ModLang.Lang.Contact_Tech;
                                 My.MyProject.Forms.FrmDialog.ShowDialog();
                                 My.MyProject.Forms.FrmDialog.Dispose();
-                                ModVariable.Log_Write("Erreur Restore Demo Data : " + ex2.Message);
+                                ModVariable.Log_Write("Erreur Restore Demo Data : " + ex.Message);
                                 ProjectData.ClearProjectError();
                             }
 

@@ -48,8 +48,7 @@ namespace BelbeFen
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception exception = ex;
-                ModVariable.Log_Write(System.Reflection.MethodBase.GetCurrentMethod().Name + " : " + exception.Message);
+                ModVariable.Log_Write(System.Reflection.MethodBase.GetCurrentMethod().Name + " : " + ex.Message);
                 // The splash screen is closed first so the dialogs below are not hidden behind it.
                 My.MyProject.Forms.FrmSplashScreen.Fermeture();
                 // This tests the settings held before this call. On the very first Load, Params
@@ -58,7 +57,7 @@ namespace BelbeFen
                 // any failure once a set with FirtsRun false was loaded.
                 if (!Params.FirtsRun || File.Exists(Path.Combine(Rep, "Params.xml")))
                 {
-                    ModVariable.Log_Write("Erreur: Chargement XML : " + "\r\n" + exception.Message);
+                    ModVariable.Log_Write("Erreur: Chargement XML : " + "\r\n" + ex.Message);
                     My.MyProject.Forms.FrmDialog.Texte = ModLang.Lang.Erreur_Parms + "\r\n" + ModLang.Lang.DataBaseRescu;
                     My.MyProject.Forms.FrmDialog.Type = 0;
                     My.MyProject.Forms.FrmDialog.ShowDialog();
@@ -130,8 +129,7 @@ namespace BelbeFen
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception exception = ex;
-                ModVariable.Log_Write("Erreur: Sauvegarde XML : " + "\r\n" + System.Reflection.MethodBase.GetCurrentMethod().Name + " : " + exception.Message);
+                ModVariable.Log_Write("Erreur: Sauvegarde XML : " + "\r\n" + System.Reflection.MethodBase.GetCurrentMethod().Name + " : " + ex.Message);
                 ProjectData.ClearProjectError();
             }
         }

@@ -753,8 +753,7 @@ namespace BelbeFen
             bool CheckForInternetConnectionRet;
             int desc = InternetConnectionIsConfigured;
 
-            int Ret = InternetGetConnectedState(ref desc, 0);
-            if (Ret == 1)
+            if (InternetGetConnectedState(ref desc, 0) == 1)
             {
                 CheckForInternetConnectionRet = true;
             }
