@@ -74,17 +74,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = PictureBox_Parametre_Click;
+            EventHandler clickHandler = PictureBox_Parametre_Click;
             var pictureBox_Parametre = _PictureBox_Parametre;
             if (pictureBox_Parametre != null)
             {
-                pictureBox_Parametre.Click -= value2;
+                pictureBox_Parametre.Click -= clickHandler;
             }
             _PictureBox_Parametre = value;
             pictureBox_Parametre = _PictureBox_Parametre;
             if (pictureBox_Parametre != null)
             {
-                pictureBox_Parametre.Click += value2;
+                pictureBox_Parametre.Click += clickHandler;
             }
         }
     }
@@ -98,17 +98,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = PictureBox_About_Click;
+            EventHandler clickHandler = PictureBox_About_Click;
             var pictureBox_About = _PictureBox_About;
             if (pictureBox_About != null)
             {
-                pictureBox_About.Click -= value2;
+                pictureBox_About.Click -= clickHandler;
             }
             _PictureBox_About = value;
             pictureBox_About = _PictureBox_About;
             if (pictureBox_About != null)
             {
-                pictureBox_About.Click += value2;
+                pictureBox_About.Click += clickHandler;
             }
         }
     }
@@ -161,17 +161,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = Timer_Hour_Tick;
+            EventHandler tickHandler = Timer_Hour_Tick;
             var timer_Hour = _Timer_Hour;
             if (timer_Hour != null)
             {
-                timer_Hour.Tick -= value2;
+                timer_Hour.Tick -= tickHandler;
             }
             _Timer_Hour = value;
             timer_Hour = _Timer_Hour;
             if (timer_Hour != null)
             {
-                timer_Hour.Tick += value2;
+                timer_Hour.Tick += tickHandler;
             }
         }
     }
@@ -185,17 +185,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = PictureBox_Data_Click;
+            EventHandler clickHandler = PictureBox_Data_Click;
             var pictureBox_Data = _PictureBox_Data;
             if (pictureBox_Data != null)
             {
-                pictureBox_Data.Click -= value2;
+                pictureBox_Data.Click -= clickHandler;
             }
             _PictureBox_Data = value;
             pictureBox_Data = _PictureBox_Data;
             if (pictureBox_Data != null)
             {
-                pictureBox_Data.Click += value2;
+                pictureBox_Data.Click += clickHandler;
             }
         }
     }
@@ -235,17 +235,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = PictureBox_Aide_Click;
+            EventHandler clickHandler = PictureBox_Aide_Click;
             var pictureBox_Aide = _PictureBox_Aide;
             if (pictureBox_Aide != null)
             {
-                pictureBox_Aide.Click -= value2;
+                pictureBox_Aide.Click -= clickHandler;
             }
             _PictureBox_Aide = value;
             pictureBox_Aide = _PictureBox_Aide;
             if (pictureBox_Aide != null)
             {
-                pictureBox_Aide.Click += value2;
+                pictureBox_Aide.Click += clickHandler;
             }
         }
     }
@@ -272,20 +272,20 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_CheckLicence_DoWork;
-            RunWorkerCompletedEventHandler value3 = BackgroundWorker_CheckLicence_RunWorkerCompleted;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_CheckLicence_DoWork;
+            RunWorkerCompletedEventHandler runWorkerCompletedHandler = BackgroundWorker_CheckLicence_RunWorkerCompleted;
             var backgroundWorker_CheckLicence = _BackgroundWorker_CheckLicence;
             if (backgroundWorker_CheckLicence != null)
             {
-                backgroundWorker_CheckLicence.DoWork -= value2;
-                backgroundWorker_CheckLicence.RunWorkerCompleted -= value3;
+                backgroundWorker_CheckLicence.DoWork -= doWorkHandler;
+                backgroundWorker_CheckLicence.RunWorkerCompleted -= runWorkerCompletedHandler;
             }
             _BackgroundWorker_CheckLicence = value;
             backgroundWorker_CheckLicence = _BackgroundWorker_CheckLicence;
             if (backgroundWorker_CheckLicence != null)
             {
-                backgroundWorker_CheckLicence.DoWork += value2;
-                backgroundWorker_CheckLicence.RunWorkerCompleted += value3;
+                backgroundWorker_CheckLicence.DoWork += doWorkHandler;
+                backgroundWorker_CheckLicence.RunWorkerCompleted += runWorkerCompletedHandler;
             }
         }
     }
@@ -312,17 +312,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = Timer_Baterry_Tick;
+            EventHandler tickHandler = Timer_Baterry_Tick;
             var timer_Baterry = _Timer_Baterry;
             if (timer_Baterry != null)
             {
-                timer_Baterry.Tick -= value2;
+                timer_Baterry.Tick -= tickHandler;
             }
             _Timer_Baterry = value;
             timer_Baterry = _Timer_Baterry;
             if (timer_Baterry != null)
             {
-                timer_Baterry.Tick += value2;
+                timer_Baterry.Tick += tickHandler;
             }
         }
     }
@@ -349,17 +349,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = Button_Regist_Click;
+            EventHandler clickHandler = Button_Regist_Click;
             var button_Regist = _Button_Regist;
             if (button_Regist != null)
             {
-                button_Regist.Click -= value2;
+                button_Regist.Click -= clickHandler;
             }
             _Button_Regist = value;
             button_Regist = _Button_Regist;
             if (button_Regist != null)
             {
-                button_Regist.Click += value2;
+                button_Regist.Click += clickHandler;
             }
         }
     }
@@ -373,20 +373,20 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_Update_DoWork;
-            RunWorkerCompletedEventHandler value3 = BackgroundWorker_Update_RunWorkerCompleted;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_Update_DoWork;
+            RunWorkerCompletedEventHandler runWorkerCompletedHandler = BackgroundWorker_Update_RunWorkerCompleted;
             var backgroundWorker_Update = _BackgroundWorker_Update;
             if (backgroundWorker_Update != null)
             {
-                backgroundWorker_Update.DoWork -= value2;
-                backgroundWorker_Update.RunWorkerCompleted -= value3;
+                backgroundWorker_Update.DoWork -= doWorkHandler;
+                backgroundWorker_Update.RunWorkerCompleted -= runWorkerCompletedHandler;
             }
             _BackgroundWorker_Update = value;
             backgroundWorker_Update = _BackgroundWorker_Update;
             if (backgroundWorker_Update != null)
             {
-                backgroundWorker_Update.DoWork += value2;
-                backgroundWorker_Update.RunWorkerCompleted += value3;
+                backgroundWorker_Update.DoWork += doWorkHandler;
+                backgroundWorker_Update.RunWorkerCompleted += runWorkerCompletedHandler;
             }
         }
     }
@@ -426,17 +426,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_Baterry_DoWork;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_Baterry_DoWork;
             var backgroundWorker_Baterry = _BackgroundWorker_Baterry;
             if (backgroundWorker_Baterry != null)
             {
-                backgroundWorker_Baterry.DoWork -= value2;
+                backgroundWorker_Baterry.DoWork -= doWorkHandler;
             }
             _BackgroundWorker_Baterry = value;
             backgroundWorker_Baterry = _BackgroundWorker_Baterry;
             if (backgroundWorker_Baterry != null)
             {
-                backgroundWorker_Baterry.DoWork += value2;
+                backgroundWorker_Baterry.DoWork += doWorkHandler;
             }
         }
     }
@@ -476,17 +476,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = Timer_First_Tick;
+            EventHandler tickHandler = Timer_First_Tick;
             var timer_First = _Timer_First;
             if (timer_First != null)
             {
-                timer_First.Tick -= value2;
+                timer_First.Tick -= tickHandler;
             }
             _Timer_First = value;
             timer_First = _Timer_First;
             if (timer_First != null)
             {
-                timer_First.Tick += value2;
+                timer_First.Tick += tickHandler;
             }
         }
     }
@@ -500,17 +500,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = Timer_Network_Tick;
+            EventHandler tickHandler = Timer_Network_Tick;
             var timer_Network = _Timer_Network;
             if (timer_Network != null)
             {
-                timer_Network.Tick -= value2;
+                timer_Network.Tick -= tickHandler;
             }
             _Timer_Network = value;
             timer_Network = _Timer_Network;
             if (timer_Network != null)
             {
-                timer_Network.Tick += value2;
+                timer_Network.Tick += tickHandler;
             }
         }
     }
@@ -537,17 +537,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = Timer_Internet_Tick;
+            EventHandler tickHandler = Timer_Internet_Tick;
             var timer_Internet = _Timer_Internet;
             if (timer_Internet != null)
             {
-                timer_Internet.Tick -= value2;
+                timer_Internet.Tick -= tickHandler;
             }
             _Timer_Internet = value;
             timer_Internet = _Timer_Internet;
             if (timer_Internet != null)
             {
-                timer_Internet.Tick += value2;
+                timer_Internet.Tick += tickHandler;
             }
         }
     }
@@ -600,17 +600,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler value2 = Timer_LoadForm_Tick;
+            EventHandler tickHandler = Timer_LoadForm_Tick;
             var timer_LoadForm = _Timer_LoadForm;
             if (timer_LoadForm != null)
             {
-                timer_LoadForm.Tick -= value2;
+                timer_LoadForm.Tick -= tickHandler;
             }
             _Timer_LoadForm = value;
             timer_LoadForm = _Timer_LoadForm;
             if (timer_LoadForm != null)
             {
-                timer_LoadForm.Tick += value2;
+                timer_LoadForm.Tick += tickHandler;
             }
         }
     }
@@ -624,17 +624,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_DeleteTemps_DoWork;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_DeleteTemps_DoWork;
             var backgroundWorker_DeleteTemps = _BackgroundWorker_DeleteTemps;
             if (backgroundWorker_DeleteTemps != null)
             {
-                backgroundWorker_DeleteTemps.DoWork -= value2;
+                backgroundWorker_DeleteTemps.DoWork -= doWorkHandler;
             }
             _BackgroundWorker_DeleteTemps = value;
             backgroundWorker_DeleteTemps = _BackgroundWorker_DeleteTemps;
             if (backgroundWorker_DeleteTemps != null)
             {
-                backgroundWorker_DeleteTemps.DoWork += value2;
+                backgroundWorker_DeleteTemps.DoWork += doWorkHandler;
             }
         }
     }
@@ -648,20 +648,20 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            KeyPressEventHandler value2 = TextBox_Barcode_KeyPress;
-            EventHandler value3 = TextBox_Barcode_GotFocus;
+            KeyPressEventHandler keyPressHandler = TextBox_Barcode_KeyPress;
+            EventHandler gotFocusHandler = TextBox_Barcode_GotFocus;
             var textBox_Barcode = _TextBox_Barcode;
             if (textBox_Barcode != null)
             {
-                textBox_Barcode.KeyPress -= value2;
-                textBox_Barcode.GotFocus -= value3;
+                textBox_Barcode.KeyPress -= keyPressHandler;
+                textBox_Barcode.GotFocus -= gotFocusHandler;
             }
             _TextBox_Barcode = value;
             textBox_Barcode = _TextBox_Barcode;
             if (textBox_Barcode != null)
             {
-                textBox_Barcode.KeyPress += value2;
-                textBox_Barcode.GotFocus += value3;
+                textBox_Barcode.KeyPress += keyPressHandler;
+                textBox_Barcode.GotFocus += gotFocusHandler;
             }
         }
     }
@@ -675,20 +675,20 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_RapportGlobal_DoWork;
-            RunWorkerCompletedEventHandler value3 = BackgroundWorker_RapportGlobal_RunWorkerCompleted;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_RapportGlobal_DoWork;
+            RunWorkerCompletedEventHandler runWorkerCompletedHandler = BackgroundWorker_RapportGlobal_RunWorkerCompleted;
             var backgroundWorker_RapportGlobal = _BackgroundWorker_RapportGlobal;
             if (backgroundWorker_RapportGlobal != null)
             {
-                backgroundWorker_RapportGlobal.DoWork -= value2;
-                backgroundWorker_RapportGlobal.RunWorkerCompleted -= value3;
+                backgroundWorker_RapportGlobal.DoWork -= doWorkHandler;
+                backgroundWorker_RapportGlobal.RunWorkerCompleted -= runWorkerCompletedHandler;
             }
             _BackgroundWorker_RapportGlobal = value;
             backgroundWorker_RapportGlobal = _BackgroundWorker_RapportGlobal;
             if (backgroundWorker_RapportGlobal != null)
             {
-                backgroundWorker_RapportGlobal.DoWork += value2;
-                backgroundWorker_RapportGlobal.RunWorkerCompleted += value3;
+                backgroundWorker_RapportGlobal.DoWork += doWorkHandler;
+                backgroundWorker_RapportGlobal.RunWorkerCompleted += runWorkerCompletedHandler;
             }
         }
     }
@@ -702,20 +702,20 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_RapportUser_DoWork;
-            RunWorkerCompletedEventHandler value3 = BackgroundWorker_RapportUser_RunWorkerCompleted;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_RapportUser_DoWork;
+            RunWorkerCompletedEventHandler runWorkerCompletedHandler = BackgroundWorker_RapportUser_RunWorkerCompleted;
             var backgroundWorker_RapportUser = _BackgroundWorker_RapportUser;
             if (backgroundWorker_RapportUser != null)
             {
-                backgroundWorker_RapportUser.DoWork -= value2;
-                backgroundWorker_RapportUser.RunWorkerCompleted -= value3;
+                backgroundWorker_RapportUser.DoWork -= doWorkHandler;
+                backgroundWorker_RapportUser.RunWorkerCompleted -= runWorkerCompletedHandler;
             }
             _BackgroundWorker_RapportUser = value;
             backgroundWorker_RapportUser = _BackgroundWorker_RapportUser;
             if (backgroundWorker_RapportUser != null)
             {
-                backgroundWorker_RapportUser.DoWork += value2;
-                backgroundWorker_RapportUser.RunWorkerCompleted += value3;
+                backgroundWorker_RapportUser.DoWork += doWorkHandler;
+                backgroundWorker_RapportUser.RunWorkerCompleted += runWorkerCompletedHandler;
             }
         }
     }
@@ -729,17 +729,17 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_RapportForUser_DoWork;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_RapportForUser_DoWork;
             var backgroundWorker_RapportForUser = _BackgroundWorker_RapportForUser;
             if (backgroundWorker_RapportForUser != null)
             {
-                backgroundWorker_RapportForUser.DoWork -= value2;
+                backgroundWorker_RapportForUser.DoWork -= doWorkHandler;
             }
             _BackgroundWorker_RapportForUser = value;
             backgroundWorker_RapportForUser = _BackgroundWorker_RapportForUser;
             if (backgroundWorker_RapportForUser != null)
             {
-                backgroundWorker_RapportForUser.DoWork += value2;
+                backgroundWorker_RapportForUser.DoWork += doWorkHandler;
             }
         }
     }
@@ -844,23 +844,23 @@ public partial class FrmMain : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            DoWorkEventHandler value2 = BackgroundWorker_DataWeb_DoWork;
-            ProgressChangedEventHandler value3 = BackgroundWorker_DataWeb_ProgressChanged;
-            RunWorkerCompletedEventHandler value4 = BackgroundWorker_DataWeb_RunWorkerCompleted;
+            DoWorkEventHandler doWorkHandler = BackgroundWorker_DataWeb_DoWork;
+            ProgressChangedEventHandler progressChangedHandler = BackgroundWorker_DataWeb_ProgressChanged;
+            RunWorkerCompletedEventHandler runWorkerCompletedHandler = BackgroundWorker_DataWeb_RunWorkerCompleted;
             var backgroundWorker_DataWeb = _BackgroundWorker_DataWeb;
             if (backgroundWorker_DataWeb != null)
             {
-                backgroundWorker_DataWeb.DoWork -= value2;
-                backgroundWorker_DataWeb.ProgressChanged -= value3;
-                backgroundWorker_DataWeb.RunWorkerCompleted -= value4;
+                backgroundWorker_DataWeb.DoWork -= doWorkHandler;
+                backgroundWorker_DataWeb.ProgressChanged -= progressChangedHandler;
+                backgroundWorker_DataWeb.RunWorkerCompleted -= runWorkerCompletedHandler;
             }
             _BackgroundWorker_DataWeb = value;
             backgroundWorker_DataWeb = _BackgroundWorker_DataWeb;
             if (backgroundWorker_DataWeb != null)
             {
-                backgroundWorker_DataWeb.DoWork += value2;
-                backgroundWorker_DataWeb.ProgressChanged += value3;
-                backgroundWorker_DataWeb.RunWorkerCompleted += value4;
+                backgroundWorker_DataWeb.DoWork += doWorkHandler;
+                backgroundWorker_DataWeb.ProgressChanged += progressChangedHandler;
+                backgroundWorker_DataWeb.RunWorkerCompleted += runWorkerCompletedHandler;
             }
         }
     }
