@@ -190,24 +190,24 @@ namespace BelbeFen
                 }
 
                 {
-                  var withBlock = new BPointage();
-                  withBlock.Font = new Font("Segoe UI Light", 14f, FontStyle.Regular);
-                  withBlock.Left = checked(x * 220);
-                  withBlock.Top = checked(y * 150);
-                  withBlock.Width = 214;
-                  withBlock.Height = 144;
-                  withBlock.Visible = true;
+                  var NewBPointage = new BPointage();
+                  NewBPointage.Font = new Font("Segoe UI Light", 14f, FontStyle.Regular);
+                  NewBPointage.Left = checked(x * 220);
+                  NewBPointage.Top = checked(y * 150);
+                  NewBPointage.Width = 214;
+                  NewBPointage.Height = 144;
+                  NewBPointage.Visible = true;
                   switch (Conversions.ToInteger(rdr["Sex"]))
                   {
                     case 0:
                       {
-                        withBlock.ImageBouton = Image_homme.Images[Conversions.ToInteger(rdr["Images"])];
+                        NewBPointage.ImageBouton = Image_homme.Images[Conversions.ToInteger(rdr["Images"])];
                         break;
                       }
 
                     case 1:
                       {
-                        withBlock.ImageBouton = Image_Femme.Images[Conversions.ToInteger(rdr["Images"])];
+                        NewBPointage.ImageBouton = Image_Femme.Images[Conversions.ToInteger(rdr["Images"])];
                         break;
                       }
 
@@ -215,50 +215,50 @@ namespace BelbeFen
                       {
                         try
                         {
-                          withBlock.ImageBouton = Image_Autre.Images[Conversions.ToInteger(rdr["Images"])];
+                          NewBPointage.ImageBouton = Image_Autre.Images[Conversions.ToInteger(rdr["Images"])];
                         }
                         catch (Exception ex)
                         {
                           ModVariable.Log_Write(System.Reflection.MethodBase.GetCurrentMethod().Name + " : " + ex.Message);
-                          withBlock.ImageBouton = null;
+                          NewBPointage.ImageBouton = null;
                         }
 
                         break;
                       }
                   }
 
-                  withBlock.Statut = Conversions.ToInteger(rdr["Statuts"]);
-                  switch (withBlock.Statut)
+                  NewBPointage.Statut = Conversions.ToInteger(rdr["Statuts"]);
+                  switch (NewBPointage.Statut)
                   {
                     case 0:
                       {
-                        withBlock.BackColor = ModVariable.ColorPointageNoWork;
+                        NewBPointage.BackColor = ModVariable.ColorPointageNoWork;
                         break;
                       }
 
                     case 1:
                       {
-                        withBlock.BackColor = ModVariable.ColorPointageWork;
-                        withBlock.Text2 = rdr["DebPointage"].ToString();
+                        NewBPointage.BackColor = ModVariable.ColorPointageWork;
+                        NewBPointage.Text2 = rdr["DebPointage"].ToString();
                         break;
                       }
 
                     case 2:
                       {
-                        withBlock.BackColor = ModVariable.ColorPointagePause;
-                        withBlock.Text2 = rdr["DebPause"].ToString();
+                        NewBPointage.BackColor = ModVariable.ColorPointagePause;
+                        NewBPointage.Text2 = rdr["DebPause"].ToString();
                         break;
                       }
                   }
 
-                  withBlock.Tag = rdr["ID"];
-                  withBlock.Text1 = Conversions.ToString(rdr["Name"]);
-                  withBlock.IdPointage = Conversions.ToInteger(rdr["IDPoint"]);
-                  withBlock.IdPause = Conversions.ToInteger(rdr["IDPause"]);
-                  withBlock.Region = ModShape.RoundedRegion(withBlock.Size, 10);
-                  Panel_Personnel.Controls.Add(withBlock);
-                  withBlock.Click += Bouttons_Perso_Click;
-                  withBlock = null;
+                  NewBPointage.Tag = rdr["ID"];
+                  NewBPointage.Text1 = Conversions.ToString(rdr["Name"]);
+                  NewBPointage.IdPointage = Conversions.ToInteger(rdr["IDPoint"]);
+                  NewBPointage.IdPause = Conversions.ToInteger(rdr["IDPause"]);
+                  NewBPointage.Region = ModShape.RoundedRegion(NewBPointage.Size, 10);
+                  Panel_Personnel.Controls.Add(NewBPointage);
+                  NewBPointage.Click += Bouttons_Perso_Click;
+                  NewBPointage = null;
                   x = checked(x + 1);
                 }
               }
@@ -520,10 +520,10 @@ namespace BelbeFen
     {
       foreach (BPointage Bt in Panel_Personnel.Controls)
       {
-        string[] tmp = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", Conversions.ToString(Bt.Tag), "=", "Statuts;DebPointage;DebPause;IDPoint;IDPause", "*", "", "", "=", "", "", "", "", ""), ";");
-        if (Bt.Statut != Conversions.ToInteger(tmp[0]))
+        string[] Info = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", Conversions.ToString(Bt.Tag), "=", "Statuts;DebPointage;DebPause;IDPoint;IDPause", "*", "", "", "=", "", "", "", "", ""), ";");
+        if (Bt.Statut != Conversions.ToInteger(Info[0]))
         {
-          Bt.Statut = Conversions.ToInteger(tmp[0]);
+          Bt.Statut = Conversions.ToInteger(Info[0]);
           switch (Bt.Statut)
           {
             case 0:
@@ -536,20 +536,20 @@ namespace BelbeFen
             case 1:
               {
                 Bt.BackColor = ModVariable.ColorPointageWork;
-                Bt.Text2 = tmp[1];
+                Bt.Text2 = Info[1];
                 break;
               }
 
             case 2:
               {
                 Bt.BackColor = ModVariable.ColorPointagePause;
-                Bt.Text2 = tmp[2];
+                Bt.Text2 = Info[2];
                 break;
               }
           }
 
-          Bt.IdPointage = Conversions.ToInteger(tmp[3]);
-          Bt.IdPause = Conversions.ToInteger(tmp[4]);
+          Bt.IdPointage = Conversions.ToInteger(Info[3]);
+          Bt.IdPause = Conversions.ToInteger(Info[4]);
           Bt.Pause = ModSQLite.CountTypePointage(Conversions.ToInteger(Bt.Tag), 2);
           Bt.Repas = ModSQLite.CountTypePointage(Conversions.ToInteger(Bt.Tag), 3);
           Bt.Refresh();

@@ -312,7 +312,7 @@ namespace BelbeFen
 			Collection<string> Files, AdrMail;
 			// Semicolons between addresses in Email are read as commas, so each row keeps its four fields.
 			string[] users = Strings.Split(ModSQLite.SelectRecord("Personnels", "Statuts", Conversions.ToString(99), "<>", "ID;Email;DateRapport;Name", "ID, REPLACE(Email, ';', ',') AS Email, DateRapport, Name", "", "", "=", "", "", "", "", ""), ";", -1, CompareMethod.Binary);
-			bool AllOk = false;
+			bool ErrorSend = false;
 			for (int i = 0, loopTo = users.Length - 4; i <= loopTo; i += 4)
 			{
 				bool ok = false;
@@ -376,13 +376,13 @@ namespace BelbeFen
 						else
 						{
 							ModVariable.Log_Write("Error Send Mail Rapport for User to : " + users[i + 3]);
-							AllOk = true;
+							ErrorSend = true;
 						}
 					}
 				}
 			}
 
-			if (!AllOk)
+			if (!ErrorSend)
 				SendRapForUser = true;
 		}
 

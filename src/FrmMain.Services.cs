@@ -54,18 +54,18 @@ namespace BelbeFen
             else
             {
                 // Ajoute le bouton Tout le personnel
-                var _withBlock = new BService();
-                _withBlock.Font = new Font("Segoe UI Light", 10f);
-                _withBlock.BackColor = ModVariable.ColorPointageNoWork;
-                _withBlock.Left = checked(Y * 200 + Reste);
-                _withBlock.Top = 0;
-                _withBlock.Width = 194;
-                _withBlock.Height = 74;
-                _withBlock.Texte = ModLang.Lang.AllWoker;
-                _withBlock.Visible = true;
-                _withBlock.Region = ModShape.RoundedRegion(_withBlock.Size, 10, ModShape.Corner.None);
-                Panel_Service.Controls.Add(_withBlock);
-                _withBlock.Click += new EventHandler(Bouttons_Service_Click);
+                var Autre = new BService();
+                Autre.Font = new Font("Segoe UI Light", 10f);
+                Autre.BackColor = ModVariable.ColorPointageNoWork;
+                Autre.Left = checked(Y * 200 + Reste);
+                Autre.Top = 0;
+                Autre.Width = 194;
+                Autre.Height = 74;
+                Autre.Texte = ModLang.Lang.AllWoker;
+                Autre.Visible = true;
+                Autre.Region = ModShape.RoundedRegion(Autre.Size, 10, ModShape.Corner.None);
+                Panel_Service.Controls.Add(Autre);
+                Autre.Click += new EventHandler(Bouttons_Service_Click);
                 Y += 1;
             }
 
@@ -85,21 +85,21 @@ namespace BelbeFen
                             {
                                 if (MyReader["Service"].ToString() != string.Empty)
                                 {
-                                    var _withBlock1 = new BService();
-                                    _withBlock1.Font = new Font("Segoe UI Light", 10f);
-                                    _withBlock1.BackColor = ModVariable.ColorPointageNoWork;
+                                    var Bouton = new BService();
+                                    Bouton.Font = new Font("Segoe UI Light", 10f);
+                                    Bouton.BackColor = ModVariable.ColorPointageNoWork;
                                     if (checked((Y + 1) * 200 + 50 + Reste) < Panel_Service.Width)
                                     {
                                         // Bouton normal
-                                        _withBlock1.Left = checked(Y * 200 + Reste);
-                                        _withBlock1.Top = 0;
-                                        _withBlock1.Width = 194;
-                                        _withBlock1.Height = 74;
-                                        _withBlock1.Texte = MyReader["Service"].ToString();
-                                        _withBlock1.Visible = true;
-                                        _withBlock1.Region = ModShape.RoundedRegion(_withBlock1.Size, 10, ModShape.Corner.None);
-                                        Panel_Service.Controls.Add(_withBlock1);
-                                        _withBlock1.Click += new EventHandler(Bouttons_Service_Click);
+                                        Bouton.Left = checked(Y * 200 + Reste);
+                                        Bouton.Top = 0;
+                                        Bouton.Width = 194;
+                                        Bouton.Height = 74;
+                                        Bouton.Texte = MyReader["Service"].ToString();
+                                        Bouton.Visible = true;
+                                        Bouton.Region = ModShape.RoundedRegion(Bouton.Size, 10, ModShape.Corner.None);
+                                        Panel_Service.Controls.Add(Bouton);
+                                        Bouton.Click += new EventHandler(Bouttons_Service_Click);
                                     }
                                     else
                                     {
@@ -122,7 +122,7 @@ namespace BelbeFen
                                         break;
                                     }
 
-                                    _withBlock1 = null;
+                                    Bouton = null;
                                     Y += 1;
                                 }
                             }

@@ -739,10 +739,10 @@ namespace BelbeFen
                     
                 }
                 int intPosIPv4 = Strings.InStr(1, strHTML, "IP : ", CompareMethod.Text) + 5;
-                int strPos = Strings.InStr(intPosIPv4, strHTML, "<br>", CompareMethod.Text);
+                int intPosEnd = Strings.InStr(intPosIPv4, strHTML, "<br>", CompareMethod.Text);
                 // A page without the markers gives no address.
-                if (intPosIPv4 > 5 && strPos > intPosIPv4)
-                    Wan = Strings.Mid(strHTML, intPosIPv4, strPos - intPosIPv4);
+                if (intPosIPv4 > 5 && intPosEnd > intPosIPv4)
+                    Wan = Strings.Mid(strHTML, intPosIPv4, intPosEnd - intPosIPv4);
             }
             
             return Wan;
