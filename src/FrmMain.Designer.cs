@@ -880,36 +880,36 @@ public partial class FrmMain : Form
 
     private void Button_Regist_Click(object sender, EventArgs e)
     {
-        string text;
-        string str = DateAndTime.DateDiff(DateInterval.Day, DateAndTime.Now, ModVariable.DateFinRegist) + " Licence Days";
+        string LicenceText;
+        string DaysLeft = DateAndTime.DateDiff(DateInterval.Day, DateAndTime.Now, ModVariable.DateFinRegist) + " Licence Days";
         switch (ModVariable.Licence)
         {
             case Licences.DemoNotRegister:
-                text = ModLang.Lang.Licence + " " + ModLang.Lang.DemoNotRegister;
+                LicenceText = ModLang.Lang.Licence + " " + ModLang.Lang.DemoNotRegister;
                 break;
             case Licences.DemoRegister:
-                text = ModLang.Lang.Licence + " " + ModLang.Lang.DemoRegister;
+                LicenceText = ModLang.Lang.Licence + " " + ModLang.Lang.DemoRegister;
                 break;
             case Licences.RegisterYear:
-                text = ModLang.Lang.Licence + " " + ModLang.Lang.RegisterYear;
+                LicenceText = ModLang.Lang.Licence + " " + ModLang.Lang.RegisterYear;
                 break;
             case Licences.RegisterMonth:
-                text = ModLang.Lang.Licence + " " + ModLang.Lang.RegisterMonth;
+                LicenceText = ModLang.Lang.Licence + " " + ModLang.Lang.RegisterMonth;
                 break;
             case Licences.Test:
-                text = ModLang.Lang.Licence + " Test";
+                LicenceText = ModLang.Lang.Licence + " Test";
                 break;
             case Licences.RegisterAll:
-                text = ModLang.Lang.Licence + " " + ModLang.Lang.RegisterAll;
-                str = "";
+                LicenceText = ModLang.Lang.Licence + " " + ModLang.Lang.RegisterAll;
+                DaysLeft = "";
                 break;
             default:
-                text = ModLang.Lang.Licence + " ???";
-                str = "";
+                LicenceText = ModLang.Lang.Licence + " ???";
+                DaysLeft = "";
                 break;
         }
         My.MyProject.Forms.FrmDialog.Type = 1;
-        My.MyProject.Forms.FrmDialog.Texte = text + "\r\n" + str;
+        My.MyProject.Forms.FrmDialog.Texte = LicenceText + "\r\n" + DaysLeft;
         My.MyProject.Forms.FrmDialog.ShowDialog();
         My.MyProject.Forms.FrmDialog.Dispose();
     }
