@@ -66,7 +66,7 @@ namespace BelbeFen
                     if (My.MyProject.Forms.FrmDialog.DialogResult == DialogResult.OK)
                     {
                         // The restore form receives the file name to look for and may change it.
-                        // Line 54 uses the name the form returns.
+                        // The RestorLocal call below uses the name the form returns.
                         My.MyProject.Forms.FrmRecupSauvegarde.NameFile = "Params.xml";
                         My.MyProject.Forms.FrmRecupSauvegarde.ShowDialog();
                         if (My.MyProject.Forms.FrmRecupSauvegarde.DialogResult == DialogResult.OK)
