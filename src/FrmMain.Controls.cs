@@ -33,10 +33,10 @@ namespace BelbeFen
         int id = ModSQLite.FindUserBarcode(TextBox_Barcode.Text);
         if (id > 0)
         {
-          string[] S = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", id.ToString(), "=", "Name;Statuts;IDPoint", "*", "", "", "=", "", "", "", "", ""), ";");
-          string Name = S[0];
-          int Statut = (int)Math.Round(Conversion.Val(S[1]));
-          string Idpoint = Conversions.ToString(Conversion.Val(S[2]));
+          string[] Selected_User = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", id.ToString(), "=", "Name;Statuts;IDPoint", "*", "", "", "=", "", "", "", "", ""), ";");
+          string Name = Selected_User[0];
+          int Statut = (int)Math.Round(Conversion.Val(Selected_User[1]));
+          string Idpoint = Conversions.ToString(Conversion.Val(Selected_User[2]));
           if (Statut == 0 | Statut == 1)
           {
             switch (Statut)
@@ -290,21 +290,21 @@ namespace BelbeFen
 
       bool Pass;
       var Bt = (BPointage)sender;
-      string[] S = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", Conversions.ToString(Bt.Tag), "=", "Name;Statuts;Pass;DebPause;DebPointage;DebutPoint;IDPoint;IDPause", "*", "", "", "=", "", "", "", "", ""), ";");
-      string Name = S[0];
-      int Statut = (int)Math.Round(Conversion.Val(S[1]));
-      string Pass2 = S[2];
-      string DebT = S[4];
-      if (S[5] != string.Empty)
+      string[] Info_User = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", Conversions.ToString(Bt.Tag), "=", "Name;Statuts;Pass;DebPause;DebPointage;DebutPoint;IDPoint;IDPause", "*", "", "", "=", "", "", "", "", ""), ";");
+      string Name = Info_User[0];
+      int Statut = (int)Math.Round(Conversion.Val(Info_User[1]));
+      string Pass2 = Info_User[2];
+      string DebT = Info_User[4];
+      if (Info_User[5] != string.Empty)
       {
-        ModVariable.Temp_Time = Conversions.ToDate(S[5]);
+        ModVariable.Temp_Time = Conversions.ToDate(Info_User[5]);
       }
 
       if (Bt.Statut != Statut)
       {
         Bt.Statut = Statut;
-        Bt.IdPointage = (int)Math.Round(Conversion.Val(S[6]));
-        Bt.IdPause = (int)Math.Round(Conversion.Val(S[7]));
+        Bt.IdPointage = (int)Math.Round(Conversion.Val(Info_User[6]));
+        Bt.IdPause = (int)Math.Round(Conversion.Val(Info_User[7]));
         Bt.Text2 = "ERROR !!!";
         Bt.BackColor = ModVariable.ColorPointageErreur;
         return;
