@@ -27,17 +27,17 @@ namespace BelbeFen
 			switch (ModParam.Params.TypeRapportGlobal)
 			{
 				case 0:
-					bool TF = false;
+					bool OneOk = false;
 					for (int i = 0, loopTo = Days.Length - 1; i <= loopTo; i++)
 					{
 						if (Operators.CompareString(Days[i], "True", false) == 0)
 						{
-							TF = true;
+							OneOk = true;
 							break;
 						}
 					}
 
-					if (TF)
+					if (OneOk)
 					{
 						int Jour = -1;
 						for (int i = 1, loopTo1 = 7; i <= loopTo1; i++)
@@ -164,17 +164,17 @@ namespace BelbeFen
 			switch (ModParam.Params.TypeRapportUser)
 			{
 				case 0:
-					bool TF = false;
+					bool OneOk = false;
 					for (int i = 0, loopTo = Days.Length - 1; i <= loopTo; i++)
 					{
 						if (Operators.CompareString(Days[i], "True", false) == 0)
 						{
-							TF = true;
+							OneOk = true;
 							break;
 						}
 					}
 
-					if (TF)
+					if (OneOk)
 					{
 						int Jour = -1;
 						for (int i = 1, loopTo1 = 7; i <= loopTo1; i++)
@@ -398,14 +398,14 @@ namespace BelbeFen
 			{
 				for (int i = 0, loopTo = CountUser - 1; i <= loopTo; i++)
 				{
-					string[] Us = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", LastID, ">", "ID;Name;Service;Email;Statuts", "*", "", "", "=", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";", -1, CompareMethod.Binary);
-					LastID = Us[0];
-					Console.WriteLine("Send User ID : " + Us[0] + " (" + Conversions.ToString(i) + ")");
-					if (Us[0] != string.Empty && ModVariable.Internet && ModPostVersion.SendUserWeb(Conversions.ToInteger(Us[0]), Us[1], Us[2], Us[3], Conversions.ToInteger(Us[4])))
+					string[] Row = Strings.Split(ModSQLite.SelectRecord("Personnels", "ID", LastID, ">", "ID;Name;Service;Email;Statuts", "*", "", "", "=", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";", -1, CompareMethod.Binary);
+					LastID = Row[0];
+					Console.WriteLine("Send User ID : " + Row[0] + " (" + Conversions.ToString(i) + ")");
+					if (Row[0] != string.Empty && ModVariable.Internet && ModPostVersion.SendUserWeb(Conversions.ToInteger(Row[0]), Row[1], Row[2], Row[3], Conversions.ToInteger(Row[4])))
 					{
 
-						Console.WriteLine("Update Personnels Send Data ID : " + Us[1]);
-						ModSQLite.UpdateRecord("Personnels", Conversions.ToString(Conversions.ToInteger(Us[0])), "Web", ModSQLite.DateToDB(DateAndTime.Now, true), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "");
+						Console.WriteLine("Update Personnels Send Data ID : " + Row[1]);
+						ModSQLite.UpdateRecord("Personnels", Conversions.ToString(Conversions.ToInteger(Row[0])), "Web", ModSQLite.DateToDB(DateAndTime.Now, true), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "");
 					}
 
 					Worker.ReportProgress(CountSend + CountUser > 1 ? (int)Conversion.Int(i / (double)(CountSend + CountUser - 1) * 100d) : 100);
@@ -419,13 +419,13 @@ namespace BelbeFen
 				LastID = "0";
 				for (int i = 0, loopTo1 = CountSend - 1; i <= loopTo1; i++)
 				{
-					string[] Us = Strings.Split(ModSQLite.SelectRecord("Pointages", "Etat", "False", "=", "ID;IDUtilisateur;Debut;Fin;Type;Designation", "*", "ID", LastID, ">", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";", -1, CompareMethod.Binary);
-					LastID = Us[0];
-					Console.WriteLine("Send Data ID : " + Us[0] + " (" + Conversions.ToString(i) + ")");
-					if (Us[0] != string.Empty && ModVariable.Internet)
+					string[] Row = Strings.Split(ModSQLite.SelectRecord("Pointages", "Etat", "False", "=", "ID;IDUtilisateur;Debut;Fin;Type;Designation", "*", "ID", LastID, ">", "", "", "", "", "And (Web is NULL or Web='') Order By ID Limit 1"), ";", -1, CompareMethod.Binary);
+					LastID = Row[0];
+					Console.WriteLine("Send Data ID : " + Row[0] + " (" + Conversions.ToString(i) + ")");
+					if (Row[0] != string.Empty && ModVariable.Internet)
 					{
 						string Type = "???";
-						switch (Conversions.ToInteger(Us[4]))
+						switch (Conversions.ToInteger(Row[4]))
 						{
 							case 1: // Arrivée
 								Type = ModLang.Lang.Work;
@@ -453,10 +453,10 @@ namespace BelbeFen
 								break;
 						}
 
-						if (ModPostVersion.SendDataWeb(Conversions.ToInteger(Us[0]), Conversions.ToInteger(Us[1]), Conversions.ToDate(Us[2]), Conversions.ToDate(Us[3]), Type, Conversions.ToInteger(Us[4]), Us[5]))
+						if (ModPostVersion.SendDataWeb(Conversions.ToInteger(Row[0]), Conversions.ToInteger(Row[1]), Conversions.ToDate(Row[2]), Conversions.ToDate(Row[3]), Type, Conversions.ToInteger(Row[4]), Row[5]))
 						{
-							Console.WriteLine("Update Pointages Send Data ID : " + Us[0]);
-							ModSQLite.UpdateRecord("Pointages", Conversions.ToString(Conversions.ToInteger(Us[0])), "Web", ModSQLite.DateToDB(DateAndTime.Now, true), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "");
+							Console.WriteLine("Update Pointages Send Data ID : " + Row[0]);
+							ModSQLite.UpdateRecord("Pointages", Conversions.ToString(Conversions.ToInteger(Row[0])), "Web", ModSQLite.DateToDB(DateAndTime.Now, true), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "");
 						}
 					}
 
