@@ -645,8 +645,8 @@ namespace BelbeFen
                         {
                             var clsFile = new FileInfo(Pieces[intFiles]);
                             strFichier = strFichier + clsFile.Name + "|";
-                            var filesUploaded = mFTP.UploadFileAsync(Pieces[intFiles], strRepFTPIDEmail + clsFile.Name, FtpRemoteExists.Overwrite, false, FtpVerify.None);
-                            while (!filesUploaded.IsCompleted)
+                            var Upload = mFTP.UploadFileAsync(Pieces[intFiles], strRepFTPIDEmail + clsFile.Name, FtpRemoteExists.Overwrite, false, FtpVerify.None);
+                            while (!Upload.IsCompleted)
                                 Application.DoEvents();
                             mFTP.SetFilePermissions(strRepFTPIDEmail + clsFile.Name, 777);
                         }
@@ -751,9 +751,9 @@ namespace BelbeFen
         public static bool CheckForInternetConnection()
         {
             bool CheckForInternetConnectionRet;
-            int desc = InternetConnectionIsConfigured;
+            int Flags = InternetConnectionIsConfigured;
 
-            if (InternetGetConnectedState(ref desc, 0) == 1)
+            if (InternetGetConnectedState(ref Flags, 0) == 1)
             {
                 CheckForInternetConnectionRet = true;
             }

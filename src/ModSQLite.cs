@@ -1159,7 +1159,7 @@ namespace BelbeFen
                 ModVariable.Log_Write(MethodBase.GetCurrentMethod().Name + " : " + ex.Message);
             }
         }
-        public static void UpdateRecordWhere(string Name_Table, string Champ01, string Value01, string T01, string Champ02 = "", string Value02 = "", string Champ03 = "", string Value03 = "", string Champ04 = "", string Value04 = "", string Champ05 = "", string Value05 = "", string Champ06 = "", string Value06 = "", string Champ07 = "", string Value07 = "", string Champ08 = "", string Value08 = "", string Champ09 = "", string Value09 = "", string Champ10 = "", string Value10 = "", string Champ11 = "", string Value11 = "", string Champ12 = "", string Value12 = "", string Champ13 = "", string Value13 = "", string Champ14 = "", string Value14 = "", string Champ15 = "", string Value15 = "", string Champ16 = "", string Value16 = "", string Champ17 = "", string Value17 = "", string Champ18 = "", string Value18 = "", string Champ19 = "", string Value19 = "", string Champ20 = "", string Value20 = "")
+        public static void UpdateRecordWhere(string Name_Table, string Champ01, string Value01, string Condition_Where, string Champ02 = "", string Value02 = "", string Champ03 = "", string Value03 = "", string Champ04 = "", string Value04 = "", string Champ05 = "", string Value05 = "", string Champ06 = "", string Value06 = "", string Champ07 = "", string Value07 = "", string Champ08 = "", string Value08 = "", string Champ09 = "", string Value09 = "", string Champ10 = "", string Value10 = "", string Champ11 = "", string Value11 = "", string Champ12 = "", string Value12 = "", string Champ13 = "", string Value13 = "", string Champ14 = "", string Value14 = "", string Champ15 = "", string Value15 = "", string Champ16 = "", string Value16 = "", string Champ17 = "", string Value17 = "", string Champ18 = "", string Value18 = "", string Champ19 = "", string Value19 = "", string Champ20 = "", string Value20 = "")
         {
             try
             {
@@ -1241,11 +1241,11 @@ namespace BelbeFen
                 {
                     sc01 = sc01 + "," + Champ20 + "=@V20";
                 }
-                // T01 is a raw WHERE condition and is not parameterised. The value "*" leaves out
+                // Condition_Where is a raw WHERE condition and is not parameterised. The value "*" leaves out
                 // the WHERE clause entirely, so every row in the table is updated.
-                if (T01 != "*")
+                if (Condition_Where != "*")
                 {
-                    sc01 = sc01 + " WHERE " + T01 + " ";
+                    sc01 = sc01 + " WHERE " + Condition_Where + " ";
                 }
                 using (SQLiteConnection cnn = new SQLiteConnection())
                 {
